@@ -1,0 +1,10 @@
+Option Strict Off
+Option Explicit On
+Module modExecFunctions
+	
+	''' <summary>
+	''' A module-level Const with no modifier is Private to this module.
+	''' </summary>
+	Const mcMODULE_NAME As String = "modExecFunctions"
+
+End Module
