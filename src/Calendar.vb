@@ -3,9 +3,6 @@ Imports Microsoft.VisualBasic.Compatibility
 <System.Runtime.InteropServices.ProgId("Calendar_NET.Calendar")> _
 Public Class Calendar
 
-    Private Declare Function GetUserDefaultLCID Lib "kernel32" () As Integer
-    Private Declare Function GetLocaleInfoA Lib "kernel32" (ByVal lcid As Integer, ByVal LCType As Integer, _
-                    ByVal lpData As String, ByVal cchData As Short) As Short
     Private Const LOCALE_IFIRSTDAYOFWEEK As Short = &H100C    ' first day of week (0-6)
 
     Friend lblDay As System.Windows.Forms.Control.ControlCollection
@@ -89,7 +86,7 @@ Public Class Calendar
 
     Public Sub MoveToToday(ByRef UseCurrentYear As Boolean)
         m_iMonth = Month(Today)
-        m_iDay = Day(Today)
+        m_iDay = Microsoft.VisualBasic.Day(Today)
         If UseCurrentYear Then m_iYear = Year(Today)
         DisplayCalendar()
     End Sub
@@ -167,7 +164,7 @@ Public Class Calendar
     Private Sub UserControl_Initialize()
         m_iYear = Year(Today)
         m_iMonth = Month(Today)
-        m_iDay = Day(Today)
+        m_iDay = Microsoft.VisualBasic.Day(Today)
         ' lblDay is the control's own Controls collection, cleared and refilled in this exact
         ' order. That makes its indexes fixed: 0-41 are the day cells in row-major order, 42-48
         ' the weekday headers. FixDaysInMonth, FixUpDisplay and ShowDate all rely on this order.
@@ -250,7 +247,7 @@ Public Class Calendar
         ' DateAdd keeps the date valid. For example, the 31st plus one month lands on the last day
         ' of the next month. "ww" moves by seven days.
         dteDate = DateAdd(stInterval, iNumber, Value)
-        m_iDay = Day(dteDate)
+        m_iDay = Microsoft.VisualBasic.Day(dteDate)
         m_iMonth = Month(dteDate)
         m_iYear = Year(dteDate)
         DisplayCalendar()
@@ -284,7 +281,7 @@ Public Class Calendar
     Private Sub SetUpPublics()
         m_iMonth = Month(m_dteStartDate)
         m_iYear = Year(m_dteStartDate)
-        m_iDay = Day(m_dteStartDate)
+        m_iDay = Microsoft.VisualBasic.Day(m_dteStartDate)
         ResetDayNames()
         SetMonthAndYear()
     End Sub
@@ -299,7 +296,7 @@ Public Class Calendar
 
         ' Day 0 of the next month is the last day of this month, for example 29 for February in a
         ' leap year. Month 12 rolls into January of the next year.
-        iNumberOfDaysInMonth = Day(DateSerial(CInt(Year_Renamed), CInt(Month_Renamed + 1), 0))
+        iNumberOfDaysInMonth = Microsoft.VisualBasic.Day(DateSerial(CInt(Year_Renamed), CInt(Month_Renamed + 1), 0))
 
         ' Clamps the day when the month or year changes to a month with fewer days.
         If Day_Renamed > iNumberOfDaysInMonth Then

@@ -14,11 +14,6 @@ Friend Class clsMessages
 	Private m_lMapViewPtr As IntPtr
 	Private m_szGUID As New Microsoft.VisualBasic.Compatibility.VB6.FixedLengthString(38)
 	Private m_lFileHandle As IntPtr = System.IntPtr.Zero
-	Declare Function OpenFileMapping Lib "Kernel32" (ByVal dwDesiredAccess As Integer, ByVal bInheritHandle As Boolean, ByVal name As String) As IntPtr
-	Declare Function MapViewOfFile Lib "Kernel32" (ByVal hFileMappingObject As IntPtr, ByVal dwDesiredAccess As Integer, ByVal dwFileOffsetHigh As Integer, ByVal dwFileOffsetLow As Integer, ByVal dwNumberOfBytesToMap As IntPtr) As IntPtr
-	Declare Function CloseHandle Lib "Kernel32" (ByVal handle As IntPtr) As Boolean
-	Declare Function UnmapViewOfFile Lib "Kernel32" (ByVal address As IntPtr) As Boolean
-	Declare Function CreateFileMapping Lib "Kernel32" (ByVal hFile As IntPtr, ByVal pAttributes As IntPtr, ByVal flProtect As Integer, ByVal dwMaximumSizeHigh As Integer, ByVal dwMaximumSizeLow As Integer, ByVal pName As String) As IntPtr
 	
 	Public Shared ReadOnly InvalidHandleValue As IntPtr = New System.IntPtr(-1)
 	
@@ -182,13 +177,13 @@ cErrorHandler:
 			
 			' 76 bytes is twice the 38-character identifier length, so the whole head identifier
 			' is copied.
-			CopyMemoryToStr(FirstMsgGUID, m_lMapViewPtr.ToInt32, 76)
+			CopyMemoryToStr(FirstMsgGUID, m_lMapViewPtr.ToInt64, 76)
 		End Get
 		Set(ByVal Value As String)
 			If m_lFileHandle.Equals(System.IntPtr.Zero) Or m_lMapViewPtr.Equals(System.IntPtr.Zero) Then Err.Raise(13)
 			If Len(Value) <> 38 Then Err.Raise(160)
 			' Writes the same 76 bytes that the getter reads, so both sides must keep that length.
-			CopyMemoryStr(m_lMapViewPtr.ToInt32, Value, 76)
+			CopyMemoryStr(m_lMapViewPtr.ToInt64, Value, 76)
 		End Set
 	End Property
 	

@@ -990,7 +990,7 @@ ProcError:
 	''' Runs Finalize at once. SuppressFinalize then stops the runtime from running it a second
 	''' time.
 	''' </summary>
-	Public Function CallFinalizeMethod() As Object
+	Public Function CallFinalizeMethod() As Object Implements _IControlType.CallFinalizeMethod
 		Finalize()
 		GC.SuppressFinalize(Me)
 	End Function

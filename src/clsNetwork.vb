@@ -1053,7 +1053,7 @@ L0:
 
     End Sub
 
-    Public Function CallFinalizeMethod() As Object
+    Public Function CallFinalizeMethod() As Object Implements _IControlType.CallFinalizeMethod
         Finalize()
         System.GC.SuppressFinalize(Me)
     End Function

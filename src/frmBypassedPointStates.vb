@@ -6,6 +6,10 @@ Partial Friend Class frmBypassedPointStates
     Private Shared m_vb6FormDefInstance As frmBypassedPointStates
     Private Shared m_InitializingDefInstance As Boolean
 	Private m_iStatus As Short
+	Private Enum eStatus
+		OK = 1
+		CancelData = 2
+	End Enum
 
     Const mcMODULE_NAME As String = "frmBypassedPointStates"
 

@@ -3,11 +3,8 @@ Option Explicit On
 Imports Microsoft.VisualBasic.Compatibility
 Partial Friend Class frmCommInterface
 #Region "Template Code"
-    ''' <summary>
-    ''' CheckIP calls this before each lookup, so a name is resolved again rather than answered from
-    ''' the resolver cache.
-    ''' </summary>
-    Private Declare Function DnsFlushResolverCache Lib "dnsapi.dll" () As Long
+    ' CheckIP calls DnsFlushResolverCache (the stubs' Win32.DnsApi) before each lookup, so a name
+    ' is resolved again rather than answered from the resolver cache.
 
     Private m_IsInitializing As Boolean = True
     Private Shared m_vb6FormDefInstance As frmCommInterface

@@ -312,9 +312,9 @@ bailTheSub:
 		
 		' Only the Points tab acts here; the Area and Panel cases do nothing.
 		Select Case SSTab1.SelectedIndex
-			Case eDiagTabs.[eDiagTabArea]
-			Case eDiagTabs.[eDiagTabPanel]
-			Case eDiagTabs.[eDiagTabPoints]
+			Case eTabNames.tabPanel
+			Case eTabNames.tabPanel
+			Case eTabNames.tabPoints
 				frmGotoPts = New frmGotoPoint
 				'UPGRADE_WARNING: Couldn't resolve default property of object frmGotoPoint.Display. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 				frmGotoPoint.DefInstance.Display(vsPointsStat)
@@ -354,9 +354,9 @@ bailTheSub:
 		On Error GoTo cmdNextIndex_Click_Error
 		
 		Select Case SSTab1.SelectedIndex
-			Case eDiagTabs.[eDiagTabArea]
-			Case eDiagTabs.[eDiagTabPanel]
-			Case eDiagTabs.[eDiagTabPoints]
+			Case eTabNames.tabPanel
+			Case eTabNames.tabPanel
+			Case eTabNames.tabPoints
 				i = Val(vsPointsStat.TextMatrix(0, 1))
 				' Pages hold 8 points each and start at 1, 9, 17 or 25, so Next from 25 wraps to
 				' 1. An empty header reads as 0 and gives a start of 8.
@@ -404,9 +404,9 @@ bailTheSub:
 		On Error GoTo cmdPreviousIndex_Click_Error
 		
 		Select Case SSTab1.SelectedIndex
-			Case eDiagTabs.[eDiagTabArea]
-			Case eDiagTabs.[eDiagTabPanel]
-			Case eDiagTabs.[eDiagTabPoints]
+			Case eTabNames.tabPanel
+			Case eTabNames.tabPanel
+			Case eTabNames.tabPoints
 				i = Val(vsPointsStat.TextMatrix(0, 1))
 				' Previous from 1 wraps to 25. Otherwise the page start drops by 8, so 17 becomes
 				' 9.

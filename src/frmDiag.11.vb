@@ -8,8 +8,6 @@ Imports VB = Microsoft.VisualBasic
 Partial Friend Class frmDiag
 	Inherits System.Windows.Forms.Form
 	
-	Public Shared Property DefInstance As frmDiag
-	
 	''' <summary>
 	''' Values are TabControl page indices, not declaration order: tabSDI is 1 and sits before
 	''' tabPoints at 2.

@@ -1,5 +1,4 @@
 Imports AxVSFlex8U
-Imports NET_CommEz200.clsCommEz200
 Imports NET_MultiString
 Imports VB = Microsoft.VisualBasic
 Partial Friend Class frmDiag

@@ -162,22 +162,22 @@ ErrHandler:
         Me.Text = GetMultiString(483)
         ' A tab not listed here sends nothing, but the cleanup below still runs.
         Select Case Me.SSTab1.SelectedIndex
-            Case eTabNames.AREA
+            Case eTabNames.tabPanel
                 lValue = SendAreaStatus()
                 If lValue Then
                     Err.Raise(vbObjectError + 5802, , , , )
                 End If
-            Case eTabNames.POINTS
+            Case eTabNames.tabPoints
                 lValue = SendPointStatus()
                 If lValue Then
                     Err.Raise(vbObjectError + 5810, , , , )
                 End If
-            Case eTabNames.OUTPUTS
+            Case eTabNames.tabOutputs
                 lValue = SendOutputsStatus()
                 If lValue Then
                     Err.Raise(vbObjectError + 5803, , , , )
                 End If
-            Case eTabNames.FLAGS
+            Case eTabNames.tabIntflags
                 lValue = SendFlagStatus()
                 If lValue Then
                     Err.Raise(vbObjectError + 5818, , , , )

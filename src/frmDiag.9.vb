@@ -33,11 +33,11 @@ Partial Friend Class frmDiag
 		vColWidths = New Object() {2500, 495}
         With vsPanelStat
             For iLoop2 = 1 To 9
-                .set_TextMatrix(iLoop2, 0, vRowTitles(iLoop2))
+                .TextMatrix(iLoop2, 0) = vRowTitles(iLoop2)
             Next iLoop2
 
             For iLoop2 = 0 To 1
-				.set_TextMatrix(0, iLoop2, vColTitles(iLoop2))
+				.TextMatrix(0, iLoop2) = vColTitles(iLoop2)
 				' ColumnWidth takes a 1-based column number, while the grid column is 0-based.
 				.set_ColWidth(iLoop2, ColumnWidth("DiagTab1_1", iLoop2 + 1, vColWidths(iLoop2)))
             Next iLoop2
@@ -49,11 +49,11 @@ Partial Friend Class frmDiag
 		vColTitles = New Object() {GetMultiString(491), GetMultiString(145)} '"Area", "Text"
         With vsAreaStat
             For iLoop2 = 1 To 11
-                .set_TextMatrix(iLoop2, 0, vRowTitles(iLoop2))
+                .TextMatrix(iLoop2, 0) = vRowTitles(iLoop2)
             Next iLoop2
 
             For iLoop2 = 0 To 1
-				.set_TextMatrix(0, iLoop2, vColTitles(iLoop2))
+				.TextMatrix(0, iLoop2) = vColTitles(iLoop2)
 				' Both columns use the single default width of 2600.
 				.set_ColWidth(iLoop2, ColumnWidth("DiagTab1_2", iLoop2 + 1, vColWidths(0)))
             Next iLoop2
@@ -67,13 +67,13 @@ Partial Friend Class frmDiag
             ' The points grid titles every row from 0 to 12 in column 0. Row 0 holds "Area"
             ' instead of a header.
             For iLoop2 = 0 To 12
-                .set_TextMatrix(iLoop2, 0, vRowTitles(iLoop2))
+                .TextMatrix(iLoop2, 0) = vRowTitles(iLoop2)
             Next iLoop2
 
             ' There is one column per point on a page. The 8 columns match the 8 points per page
             ' set for panel type 59.
             For iLoop2 = 1 To 8
-				.set_TextMatrix(0, iLoop2, vColTitles(iLoop2))
+				.TextMatrix(0, iLoop2) = vColTitles(iLoop2)
 				' The loop already starts at 1, so the column number is passed without adding 1.
 				.set_ColWidth(iLoop2, ColumnWidth("DiagTab3", iLoop2, vColWidths(0)))
             Next iLoop2
@@ -84,7 +84,7 @@ Partial Friend Class frmDiag
 		vColWidths = New Object() {1100, 2000, 1500, 1000, 1000, 2000, 2000}
         With vsOutputsStat
             For iLoop2 = 0 To 6
-				.set_TextMatrix(0, iLoop2, vColTitles(iLoop2))
+				.TextMatrix(0, iLoop2) = vColTitles(iLoop2)
 				.set_ColWidth(iLoop2, ColumnWidth("DiagTab4", iLoop2 + 1, vColWidths(iLoop2)))
             Next iLoop2
         End With
@@ -94,7 +94,7 @@ Partial Friend Class frmDiag
 		vColWidths = New Object() {2000, 2000, 2500, 1000}
         With vsControlcentre
             For iLoop2 = 0 To 3
-				.set_TextMatrix(0, iLoop2, vColTitles(iLoop2))
+				.TextMatrix(0, iLoop2) = vColTitles(iLoop2)
 				.set_ColWidth(iLoop2, ColumnWidth("DiagTab2_1", iLoop2 + 1, vColWidths(iLoop2)))
             Next iLoop2
         End With
@@ -106,11 +106,11 @@ Partial Friend Class frmDiag
 		vRowTitles = New Object() {"", GetMultiString(392), GetMultiString(400), GetMultiString(457), GetMultiString(456)} '("", "Type", "State", "PrimaryLine", "SecondaryLine ")
         With vsWpe
             For iLoop2 = 1 To 4
-                .set_TextMatrix(iLoop2, 0, vRowTitles(iLoop2))
+                .TextMatrix(iLoop2, 0) = vRowTitles(iLoop2)
             Next iLoop2
 
             For iLoop2 = 0 To 3
-				.set_TextMatrix(0, iLoop2, vColTitles(iLoop2))
+				.TextMatrix(0, iLoop2) = vColTitles(iLoop2)
 				.set_ColWidth(iLoop2, ColumnWidth("DiagTab2_2", iLoop2 + 1, vColWidths(iLoop2)))
             Next iLoop2
         End With
@@ -121,11 +121,11 @@ Partial Friend Class frmDiag
 		vRowTitles = New Object() {"", GetMultiString(1820), GetMultiString(205), GetMultiString(400), GetMultiString(461), GetMultiString(1821), GetMultiString(1822), GetMultiString(1823)} '(Access Pt Id, Serial No, State, Config, Battery Status, Battery Voltage)
         With vsWireless
             For iLoop2 = 1 To 7
-                .set_TextMatrix(iLoop2, 0, vRowTitles(iLoop2))
+                .TextMatrix(iLoop2, 0) = vRowTitles(iLoop2)
             Next iLoop2
 
             For iLoop2 = 0 To 1
-				.set_TextMatrix(0, iLoop2, vColTitles(iLoop2))
+				.TextMatrix(0, iLoop2) = vColTitles(iLoop2)
 				.set_ColWidth(iLoop2, ColumnWidth("DiagTab2_3", iLoop2 + 1, vColWidths(0)))
             Next iLoop2
         End With
@@ -137,11 +137,11 @@ Partial Friend Class frmDiag
         With vsFlagstat1
             ' Nineteen flag rows, rows 1 to 19, match the 19 titles after the blank entry.
             For iLoop2 = 1 To 19
-                .set_TextMatrix(iLoop2, 0, vRowTitles(iLoop2))
+                .TextMatrix(iLoop2, 0) = vRowTitles(iLoop2)
             Next iLoop2
 
             For iLoop2 = 0 To 1
-				.set_TextMatrix(0, iLoop2, vColTitles(iLoop2))
+				.TextMatrix(0, iLoop2) = vColTitles(iLoop2)
 				.set_ColWidth(iLoop2, ColumnWidth("DiagTab5_1", iLoop2 + 1, vColWidths(iLoop2)))
             Next iLoop2
         End With
@@ -152,11 +152,11 @@ Partial Friend Class frmDiag
 		vColTitles = New Object() {GetMultiString(1900), GetMultiString(1901)} '(Flags, Value)
         With vsFlagstat2
             For iLoop2 = 1 To 19
-                .set_TextMatrix(iLoop2, 0, vRowTitles(iLoop2))
+                .TextMatrix(iLoop2, 0) = vRowTitles(iLoop2)
             Next iLoop2
 
             For iLoop2 = 0 To 1
-				.set_TextMatrix(0, iLoop2, vColTitles(iLoop2))
+				.TextMatrix(0, iLoop2) = vColTitles(iLoop2)
 				.set_ColWidth(iLoop2, ColumnWidth("DiagTab5_2", iLoop2 + 1, vColWidths(0)))
             Next iLoop2
         End With
@@ -366,11 +366,11 @@ HandleError:
 	Private Sub vsAreaStat_MouseMoveEvent(ByVal sender As Object, ByVal e As AxVSFlex8U._IVSFlexGridEvents_MouseMoveEvent) Handles vsAreaStat.MouseMoveEvent
 		' The tooltip shows the full text of the cell under the mouse, including text cut off by
 		' the column width.
-		ToolTip1.SetToolTip(vsAreaStat, vsAreaStat.get_TextMatrix(vsAreaStat.MouseRow, vsAreaStat.MouseCol))
+		ToolTip1.SetToolTip(vsAreaStat, vsAreaStat.TextMatrix(vsAreaStat.MouseRow, vsAreaStat.MouseCol))
 	End Sub
 
 	Private Sub vsControlcentre_MouseMoveEvent(ByVal sender As Object, ByVal e As AxVSFlex8U._IVSFlexGridEvents_MouseMoveEvent) Handles vsControlcentre.MouseMoveEvent
-		ToolTip1.SetToolTip(vsControlcentre, vsControlcentre.get_TextMatrix(vsControlcentre.MouseRow, vsControlcentre.MouseCol))
+		ToolTip1.SetToolTip(vsControlcentre, vsControlcentre.TextMatrix(vsControlcentre.MouseRow, vsControlcentre.MouseCol))
 	End Sub
 
 	Private Sub vsOutputsStat_DblClick1(ByVal sender As Object, ByVal e As System.EventArgs) Handles vsOutputsStat.DblClick
@@ -443,7 +443,7 @@ HandleError:
 	End Sub
 
 	Private Sub vsOutputsStat_MouseMoveEvent(ByVal sender As Object, ByVal e As AxVSFlex8U._IVSFlexGridEvents_MouseMoveEvent) Handles vsOutputsStat.MouseMoveEvent
-		ToolTip1.SetToolTip(vsOutputsStat, vsOutputsStat.get_TextMatrix(vsOutputsStat.MouseRow, vsOutputsStat.MouseCol))
+		ToolTip1.SetToolTip(vsOutputsStat, vsOutputsStat.TextMatrix(vsOutputsStat.MouseRow, vsOutputsStat.MouseCol))
 	End Sub
 
 	Private Sub vsPanelStat_DblClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles vsPanelStat.DblClick

@@ -10,6 +10,10 @@ Partial Friend Class frmDisconnect
 
     ' form status
     Private m_iStatus As Short
+    Private Enum EZ200_COMM_RC
+        DC_OK = 1
+        DC_CANCEL = 2
+    End Enum
 
 	''' <summary>
 	''' Each instance registers itself in FormsCollection, and Dispose removes it. The first

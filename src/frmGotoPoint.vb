@@ -68,6 +68,82 @@ Friend Class frmGotoPoint
     '   empty because this form is only for points!
     '======================================================================
     Private m_sTempIndex As String
+    Const mcMODULE_NAME As String = "frmGotoPoint"
+    Private Const POINTS_PER_PAGE As Short = 8
+    Private Const LAST_PAGE_START As Short = 25
+
+    ''' <summary>
+    ''' Asks for a point number. On OK the header of the points grid (row 0, columns 1 to 8) is
+    ''' set to the page of eight that holds it, so the caller's refetch reads that page.
+    ''' </summary>
+    Public Function Display(ByRef vsGrid As AxVSFlex8U.AxVSFlexGrid) As Integer
+        Dim c As Short
+        On Error GoTo L1
+        Me.ShowDialog()
+        If m_iStatus = 1 Then
+            For c = 1 To POINTS_PER_PAGE
+                vsGrid.TextMatrix(0, c) = CStr(m_iStartIndex + c - 1)
+            Next
+        End If
+        Display = 0
+L0:
+        On Error Resume Next
+        Me.Close()
+        Exit Function
+L1:
+        Display = Err.Number
+        With gErrObj
+            .Add(Err.Number.ToString, "", "", 0, Today, TimeOfDay, -1, mcMODULE_NAME, "Display()", "", 0, "", "", gWarningLevel, "")
+            .AddlText = ""
+            .LogError()
+            .Clear()
+        End With
+        Resume L0
+    End Function
+
+    Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+        Dim iReqIndex As Integer
+        On Error GoTo L1
+        ' Empty text raises here; the error is logged and the dialog stays open.
+        iReqIndex = CInt(txtValue.Text)
+        If iReqIndex < 1 Then iReqIndex = 1
+        ' Round down to the first point of its page: point 12 gives 9.
+        m_iStartIndex = CShort(((iReqIndex - 1) \ POINTS_PER_PAGE) * POINTS_PER_PAGE + 1)
+        If m_iStartIndex > LAST_PAGE_START Then m_iStartIndex = LAST_PAGE_START
+        m_iStatus = 1
+        Me.Hide()
+        Exit Sub
+L1:
+        With gErrObj
+            .Add(Err.Number.ToString, "", "", 0, Today, TimeOfDay, -1, mcMODULE_NAME, "cmdOK_Click()", "", 0, "", "", gWarningLevel, "")
+            .AddlText = ""
+            .LogError()
+            .Clear()
+        End With
+    End Sub
+
+    Private Sub txtValue_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+        Static sPrev_Val As String
+        ' Only digits are kept: other text is put back to the last accepted value.
+        If txtValue.Text = "" Or IsNumber(txtValue.Text, -1, -1) Then
+            sPrev_Val = txtValue.Text
+        Else
+            txtValue.Text = sPrev_Val
+            Beep()
+        End If
+    End Sub
+
+    Private Sub frmGotoPoint_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+        On Error Resume Next
+        txtValue.Focus()
+    End Sub
+
+    Private Sub VBLM_SetProperties()
+        On Error Resume Next
+        cmdCancel.Text = GetMultiString(125)
+        cmdOK.Text = GetMultiString(124)
+        On Error GoTo 0
+    End Sub
 
     Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
 

@@ -1,4 +1,4 @@
-Friend Class frmImmediate
+Partial Friend Class frmImmediate
     Inherits System.Windows.Forms.Form
 
 #Region "Windows Form Designer generated code "

@@ -1,6 +1,7 @@
 Option Strict Off
 Option Explicit On
 Imports VB = Microsoft.VisualBasic
+Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 Friend Class frmInactivityDisconnect
 	Inherits System.Windows.Forms.Form
 	

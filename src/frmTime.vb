@@ -1,6 +1,7 @@
 Option Strict Off
 Option Explicit On
 Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
+Imports NET_RpsTLB.IDSComm.eEventCodes
 Friend Class frmTime
 	Inherits System.Windows.Forms.Form
 #Region "Windows Form Designer generated code "

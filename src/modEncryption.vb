@@ -6,7 +6,7 @@ Private Const mcMODULE_NAME As String = "modEncryption"
 
 Private Const MAX_DATA_SIZE As Short = 1024
 
-Private Declare Sub VB_blockEncrypt Lib "cbx_enc" Alias "_VB_blockEncrypt@20" (ByRef VBcipher As Byte, ByVal VBkey As String, ByVal VBbytes As Integer, ByRef VBtext As Byte, ByVal VBRijndael As Byte)
+' VB_blockEncrypt comes from the stubs' Win32.CbxEnc module and takes the IV and data arrays.
 
 ''' <summary>
 ''' Output layout is a 16-byte random IV, then the plaintext length as 2 bytes high-byte first, then
@@ -73,7 +73,7 @@ Public Function EncryptData(ByVal OutData As Object, ByVal Key As String) As Obj
         If ((LengthOfBytesToEncrypt Mod 16) <> 0) Then LengthOfBytesToEncrypt = LengthOfBytesToEncrypt + (16 - (LengthOfBytesToEncrypt Mod 16))
         ' Only the final chunk is ever padded. This keeps every earlier chunk exactly 1024 bytes,
         ' which DecryptData relies on when it splits the ciphertext.
-        VB_blockEncrypt(Ivector(0), FLKey.Value, LengthOfBytesToEncrypt, TempData(0), 255)
+        VB_blockEncrypt(Ivector, FLKey.Value, LengthOfBytesToEncrypt, TempData, 255)
         
         ' Build up output buffer
         OldUBound = UBound(FinalBuff)
@@ -170,7 +170,7 @@ Public Function DecryptData(ByVal InData As Object, ByVal Key As String) As Obje
         NextDataToDecrypt = NextDataToDecrypt + BytesThisPass
         ' Decryption uses the same native routine with the byte count negated.
         LengthOfBytesToDecrypt = -BytesThisPass
-        VB_blockEncrypt(Ivector(0), FLKey.Value, LengthOfBytesToDecrypt, TempData(0), 255)
+        VB_blockEncrypt(Ivector, FLKey.Value, LengthOfBytesToDecrypt, TempData, 255)
 
        For LoopPtr = 0 To BytesThisPass - 1
             ' Drops the zero padding beyond the length stored in the header.

@@ -84,6 +84,7 @@ Module modFunctions
         cmdEZDiagOutputExtPowStat = &H39
         cmdEZDiagCtrlCenterStat = &H3A
         cmdEZDiagWiredPtExpStat = &H3B
+        cmdEZDiagOutputLowSignalStrengthStatus = &H42
 
     End Enum
 

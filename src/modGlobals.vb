@@ -126,6 +126,19 @@ Module modGlobals
         smRecv
         smSend
         smAutoSync
+        smNone = 0
+    End Enum
+
+    ''' <summary>Direction of one configuration block in gDataFlowDirection.</summary>
+    Public Enum eSyncDirection
+        sdNone = 0
+        sdFromPanel = 1
+        sdToPanel = 2
+    End Enum
+
+    Public Enum eDataFlowDirection
+        dfRecv = 1
+        dfSend = 2
     End Enum
 
     Public panel_DST As Short
@@ -154,17 +167,13 @@ Module modGlobals
     Public Const gsTempIncrRecvFileName As String = "Temp_IncrRecv.Dat"
     Public giAutoIncrRecv As Integer
 
-    Public Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
 
-    Public Declare Function SetWindowPos Lib "user32" (ByVal hWnd As Integer, ByVal hWndInsertAfter As Integer, ByVal X As Integer, ByVal Y As Integer, ByVal cx As Integer, ByVal cy As Integer, ByVal wFlags As Integer) As Integer
-    Public Declare Function SetForegroundWindow Lib "user32" (ByVal hWnd As Integer) As Integer
     Public Declare Function SetFocusAPI Lib "user32" Alias "SetFocus" (ByVal hWnd As Integer) As Integer
     Public Declare Function SetActiveWindow Lib "user32" (ByVal hWnd As Integer) As Integer
-    Public Declare Function ShowWindow Lib "user32" (ByVal hWnd As Integer, ByVal nCmdShow As Integer) As Integer
 
     ''' <summary>
-    ''' HiByte, MakeLong and CalcBufferCRC_DS call into Qpro32.dll. If the DLL cannot be loaded,
-    ''' those routines log the failure and return 0.
+    ''' HiByte, MakeLong and CalcBufferCRC_DS use ShiftIL, ShiftLL and ShiftLR, which the stubs'
+    ''' Win32.Qpro32 module provides; the Qpro32.dll functions left here are not called.
     ''' </summary>
     Public Declare Function BitGet0 Lib "Qpro32.dll" (ByRef Flags As Byte, ByVal bit As Integer) As Integer
     Public Declare Function BitGet1 Lib "Qpro32.dll" (ByRef Flags As Byte, ByVal bit As Integer) As Integer
@@ -174,10 +183,7 @@ Module modGlobals
     Public Declare Function BitSet1 Lib "Qpro32.dll" (ByRef Flags As Byte, ByVal bit As Integer, ByVal Bool As Integer) As Integer
     Public Declare Function BitUnPack0 Lib "Qpro32.dll" (ByRef Flags As Byte, ByVal bit As Integer, ByVal numbits As Integer) As Integer
     Public Declare Function BitUnPack1 Lib "Qpro32.dll" (ByRef Flags As Byte, ByVal bit As Integer, ByVal numbits As Integer) As Integer
-    Public Declare Function ShiftIL Lib "Qpro32.dll" (ByVal Value As Short, ByVal numbits As Integer) As Integer
     Public Declare Function ShiftIR Lib "Qpro32.dll" (ByVal Value As Short, ByVal numbits As Integer) As Integer
-    Public Declare Function ShiftLL Lib "Qpro32.dll" (ByVal Value As Integer, ByVal numbits As Integer) As Integer
-    Public Declare Function ShiftLR Lib "Qpro32.dll" (ByVal Value As Integer, ByVal numbits As Integer) As Integer
     Public Declare Function GetBit Lib "Qpro32.dll" (ByVal Flags As String, ByVal element As Integer) As Integer
     Public Declare Function Bin2Num Lib "Qpro32.dll" (ByVal binary As String) As Integer
     Public Declare Function HiWord Lib "Qpro32.dll" (ByVal LongInt As Integer) As Integer
@@ -192,17 +198,12 @@ Module modGlobals
 
     ' These methods deal with file mapping functions
     '
-    Public Declare Function CreateFileMapping Lib "kernel32.dll" Alias "CreateFileMappingA" (ByVal hFile As Long, ByRef lpFileMappigAttributes As Long, ByVal flProtect As Long, ByVal dwMaximumSizeHigh As Long, ByVal dwMaximumSizeLow As Long, ByVal lpName As String) As Long
 
-    Public Declare Function OpenFileMapping Lib "kernel32" Alias "OpenFileMappingA" (ByVal dwDesiredAccess As Integer, ByVal bInheritHandle As Integer, ByVal lpName As String) As Integer
 
-    Public Declare Function CloseHandle Lib "kernel32" (ByVal hObject As Integer) As Integer
 
     Public Const FILE_MAP_WRITE As Short = &H2S
     Public Const PAGE_READWRITE As Short = &H4S
-    Public Declare Function MapViewOfFile Lib "kernel32" (ByVal hFileMappingObject As Integer, ByVal dwDesiredAccess As Integer, ByVal dwFileOffsetHigh As Integer, ByVal dwFileOffsetLow As Integer, ByVal dwNumberOfBytesToMap As Integer) As Integer
 
-    Public Declare Function UnmapViewOfFile Lib "kernel32" (ByVal lpBaseAddress As Object) As Integer
 
     Public Declare Sub CopyMemory Lib "kernel32" Alias "RtlMoveMemory" (ByRef dest As Object, ByRef Source As Object, ByVal NumBytes As Integer)
 
@@ -1437,7 +1438,7 @@ RemoveGUIDObject_Error:
         Resume RemoveGUIDObject_Exit
     End Sub
 
-    Public Sub CopyMemoryStr(ByVal lMemPtr As Integer, ByVal strval As String, ByVal NumBytes As Integer)
+    Public Sub CopyMemoryStr(ByVal lMemPtr As Long, ByVal strval As String, ByVal NumBytes As Integer)
         Dim bytestr(NumBytes - 1) As Byte
         Dim ssst As IntPtr
         ssst = New IntPtr(lMemPtr)
@@ -1449,7 +1450,7 @@ RemoveGUIDObject_Error:
         bytestr = Nothing
     End Sub
 
-    Public Sub CopyMemoryToStr(ByRef strval As String, ByVal lMemPtr As Integer, ByVal NumBytes As Integer)
+    Public Sub CopyMemoryToStr(ByRef strval As String, ByVal lMemPtr As Long, ByVal NumBytes As Integer)
         Dim bytestr() As Byte
         Dim ssst As IntPtr
 

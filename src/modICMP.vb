@@ -52,18 +52,10 @@ Module modICMP
         <VBFixedString(1), System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.ByValTStr, SizeConst:=1)> Public Byte1 As String
     End Structure
 
-    ''' <summary>
-    ''' Returns -1 when the text is not a dotted address, which is how a host name is told apart
-    ''' from an IP.
-    ''' </summary>
-    Private Declare Function inet_addr Lib "wsock32.dll" (ByVal addr As String) As Integer
-    Private Declare Function GetHostByName Lib "wsock32.dll" Alias "gethostbyname" (ByVal HostName As String) As Integer
-    Private Declare Function IcmpCreateFile Lib "icmp.dll" () As Integer
-    Private Declare Function IcmpCloseHandle Lib "icmp.dll" (ByVal HANDLE As Integer) As Boolean
-    ''' <summary>
-    ''' Returns the number of replies received, so zero means no reply.
-    ''' </summary>
-    Public Declare Auto Function IcmpSendEcho Lib "ICMP.DLL" (ByVal IcmpHandle As IntPtr, ByVal DestinationAddress As Integer, ByVal RequestData As String, ByVal RequestSize As Integer, ByRef RequestOptions As IP_OPTION_INFORMATION, ByRef ReplyBuffer As IP_ECHO_REPLY, ByVal ReplySize As Integer, ByVal Timeout As Integer) As Integer
+    ' inet_addr, GetHostByName, IcmpCreateFile, IcmpSendEcho and IcmpCloseHandle come from the
+    ' stubs' Win32.Wsock32 and Win32.Icmp modules. inet_addr returns -1 when the text is not a
+    ' dotted address, which is how a host name is told apart from an IP; IcmpSendEcho returns the
+    ' number of replies received, so zero means no reply.
 
     ''' <summary>
     ''' Maps an IP_STATUS code to localized text. Codes not listed here leave the result as Nothing.
@@ -200,25 +192,9 @@ Module modICMP
                 Status = GetMultiString(1486)
                 GoTo ExitProc
             Else
-                'build an overlay in memory for the HostEnt Data
-                CopyMemory(HostEnt.h_name, lAddr, Len(HostEnt))
-
-                'pull back the AddrList pointer in the memory overlay
-                lAddrList = HostEnt.h_addr_list
-                ' Reads the first entry of h_addr_list, which points to the first address.
-                CopyMemory(lAddrPtr, lAddrList, 4)
-
-                'pull the dotted IP from the list pointed to by the AddrList
-                CopyMemory(Buffer(1), lAddrPtr, 32)
-                ' Reads the 4 address bytes, in network byte order.
-                CopyMemory(lIPAddress, lAddrPtr, 4)
-
-                'Move this structure into a string that we can parse
-                CopyMemory(N_Addr, lIPAddress, 4)
-
-                'Interpret IP network address in its ASCII format
-                'remember N_Addr is in Network Byte Order
-                sIpAddr = Asc(N_Addr.Byte4) & "." & Asc(N_Addr.Byte3) & "." & Asc(N_Addr.Byte2) & "." & Asc(N_Addr.Byte1)
+                ' The stand-in GetHostByName returns the first address itself, in network byte
+                ' order, not a HOSTENT pointer to walk; this gives it in its dotted form.
+                sIpAddr = New System.Net.IPAddress(lAddr And &HFFFFFFFFL).ToString()
 
                 'Update addr
                 lDestAddr = inet_addr(sIpAddr)

@@ -29,6 +29,43 @@ Module modModem
     Private iMsgTimeOut As Short
     Private Const MAX_BUFFER_SIZE As Integer = 65535
 
+    ''' <summary>Errors of the modem link, raised with Err.Raise and returned by ReceiveResponse.</summary>
+    Public Enum eModemErrors
+        emeResendRequested = vbObjectError + 7001
+        emeProtocolError = vbObjectError + 7002
+        emeDevicePasscodeError = vbObjectError + 7003
+        emeMsgTimeout = vbObjectError + 7004
+        emeDeviceMalfunction = vbObjectError + 7005
+        emeInvalidStartByte = vbObjectError + 7006
+        emeChecksumError = vbObjectError + 7007
+        emeTimeOutWaitingForSync = vbObjectError + 7008
+        emeNegResponse = vbObjectError + 7009
+        emeRainwaterRestricted = vbObjectError + 7010
+        emeInvalidOlsonTimeZone = vbObjectError + 7011
+        emeInvalidTimeZone = vbObjectError + 7012
+        emeTimeOutOfRange = vbObjectError + 7013
+        emeExtensionDisabled = vbObjectError + 7014
+        emeZoneActivated = vbObjectError + 7015
+        emeFileInfoSendFailed = vbObjectError + 7016
+        emeAccountIdSendFailed = vbObjectError + 7017
+        emeNoDevicesSendFailed = vbObjectError + 7018
+        emeInvalidDeviceName = vbObjectError + 7019
+        emeThresholdValueOutOfRange = vbObjectError + 7020
+        emeGroupNotFound = vbObjectError + 7021
+        emeLocationNotFound = vbObjectError + 7022
+        emeDeviceMsgSendFailed = vbObjectError + 7023
+        emeFragmntPatnAlgPsts = vbObjectError + 7024
+    End Enum
+
+    ''' <summary>A ReceiveResponse result that asks for the message again.</summary>
+    Public Enum eATCommands
+        eatResendMsg = 1
+    End Enum
+
+    Public Enum eFuncErrors
+        PIF_OK = 0
+    End Enum
+
     ''' <summary>
     ''' Sends msg and reads the reply, retrying within RetryMax. Returns 0 or the raised error
     ''' number, and notifies the owner and the queue on every path that reaches ResponseDone.

@@ -782,7 +782,7 @@ CalculateChecksumError:
 		End If
 		timestamp_Panel(2) = CStr(sDay)
 		
-		sHour = Hex(Day(sDate))
+		sHour = Hex(Microsoft.VisualBasic.Day(sDate))
 		If Len(sHour) < 2 Then
 			sHour = "0" & sHour
 		End If

@@ -1,0 +1,69 @@
+Imports System.IO
+Imports NET_RpsTLB
+
+Public Class ToolboxTests
+
+	''' <summary>A PIF that only holds a configuration image.</summary>
+	Private Class ImagePif
+		Implements IPifDef
+		Public Image(4095) As Byte
+		Public Function GetParam(ByVal ParamID As Integer, ByVal Index As Integer, ByVal Field As Integer, ByRef Value As Object) As Integer Implements IPifDef.GetParam
+			Return 0
+		End Function
+		Public Function SetParam(ByVal ParamID As Integer, ByVal Index As Integer, ByVal Field As Integer, ByVal Value As Object) As Integer Implements IPifDef.SetParam
+			Return 0
+		End Function
+		Public ReadOnly Property Datfile() As String Implements IPifDef.Datfile
+			Get
+				Return ""
+			End Get
+		End Property
+		Public ReadOnly Property PifContents() As Byte() Implements IPifDef.PifContents
+			Get
+				Return CType(Image.Clone(), Byte())
+			End Get
+		End Property
+		Public Function PifInsert(ByVal Data() As Byte, ByVal Offset As Integer) As Integer Implements IPifDef.PifInsert
+			Array.Copy(Data, 0, Image, Offset, Data.Length)
+			Return 0
+		End Function
+		Public Function LoadPIF(ByVal FileName As String) As Integer Implements IPifDef.LoadPIF
+			Return 0
+		End Function
+		Public Function SavePIF(ByVal FileName As String) As Integer Implements IPifDef.SavePIF
+			Return 0
+		End Function
+	End Class
+
+	<Fact>
+	Public Sub BlockChecksumsCoverEachBlockOfTheImage()
+		Dim pif As New ImagePif
+		pif.Image(23) = &H31        ' first byte of block 0
+		pif.Image(195 * 20) = &H32  ' first byte of block 20
+		gPIF = pif
+		Assert.Equal(0, CalCBlockChecksums())
+		Dim block0(171) As Object, block20(195) As Object, block1(194) As Object
+		For i As Integer = 0 To 171 : block0(i) = pif.Image(23 + i) : Next
+		For i As Integer = 0 To 195 : block20(i) = pif.Image(3900 + i) : Next
+		For i As Integer = 0 To 194 : block1(i) = CByte(0) : Next
+		Assert.Equal(Calc_crc16(block0), CInt(gCBlockChk_Rps(0)))
+		Assert.Equal(Calc_crc16(block20), CInt(gCBlockChk_Rps(20)))
+		Assert.Equal(Calc_crc16(block1), CInt(gCBlockChk_Rps(1)))
+		Assert.NotEqual(CInt(gCBlockChk_Rps(1)), CInt(gCBlockChk_Rps(0)))
+	End Sub
+
+	<Fact>
+	Public Sub AnErrorIsWrittenToTheErrorFile()
+		Dim errFile As String = Path.GetTempFileName()
+		gErrObj = New ErrorObject.clsErrorObject
+		gErrObj.AppErrorFile = errFile
+		gErrObj.FileSection = "COMM"
+		gPIF = Nothing
+		' Without a PIF the checksums can't be read: the handler logs the error and returns it.
+		Assert.Equal(91, CalCBlockChecksums())
+		Dim logged As String = File.ReadAllText(errFile)
+		Assert.Contains("COMM", logged)
+		Assert.Contains("Error 91 in modToolbox.CalCBlockChecksums()", logged)
+		File.Delete(errFile)
+	End Sub
+End Class
