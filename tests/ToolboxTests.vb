@@ -1,4 +1,5 @@
 Imports System.IO
+Imports Microsoft.Win32
 Imports NET_RpsTLB
 
 Public Class ToolboxTests
@@ -65,5 +66,17 @@ Public Class ToolboxTests
 		Assert.Contains("COMM", logged)
 		Assert.Contains("Error 91 in modToolbox.CalCBlockChecksums()", logged)
 		File.Delete(errFile)
+	End Sub
+
+	<Fact>
+	Public Sub DefaultsWrittenAtStartAreReadOnTheNextStart()
+		Using key As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\RPS\Communications")
+			key.DeleteValue("NumOfNaks", False)
+		End Using
+		InitApplicationVariables()
+		Assert.Equal("5", ReadFromRegistry("RPS", "Communications", "NumOfNaks", "-1"))
+		WriteToRegistry("RPS", "Communications", "NumOfNaks", "7")
+		InitApplicationVariables()
+		Assert.Equal(7, CInt(gNumOfNaks))
 	End Sub
 End Class
