@@ -27,7 +27,7 @@ Public Module Program
 			{"CommPort", "1"}, {"InitString", "ATZ"}, {"ResetString", "ATZ"}, {"sDataPhone", ""}, {"sVoicePhone", ""},
 			{"DataBits", "8"}, {"Parity", "N"}, {"StopBits", "1"}, {"sPostDialString", ""}, {"lPanelType", "59"},
 			{"szPanelGUID", "{00000000-0000-0000-0000-000000000000}"}, {"sPanelName", "Example panel"},
-			{"Remote", "False"}, {"pif", "example.pif"}, {"settle", "3"}}
+			{"Remote", "False"}, {"pif", "example.pif"}, {"settle", "3"}, {"RPSPath", "rps"}}
 		For i As Integer = 0 To args.Length - 1
 			If args(i).StartsWith("--") AndAlso i + 1 < args.Length Then
 				If args(i) = "--settings" Then ReadSettings(args(i + 1), values) Else values(args(i).Substring(2)) = args(i + 1)
@@ -38,11 +38,15 @@ Public Module Program
 		Next
 		mSettle = TimeSpan.FromSeconds(Val(values("settle")))
 
-		' Under Mono, CreateObject finds a managed class by its ProgIdAttribute in the dlls beside
-		' the exe; there is no COM registration to go through.
-		Dim comm As Object = CreateObject("clsCommunication_NET.clsCommunication")
-		Say("created: " & comm.GetType().FullName & " from " & comm.GetType().Assembly.GetName().Name)
+		' The host's installation keeps its folder and its icon in the registry, where the plug-in
+		' reads them.
+		Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\RPS\Setup")
+			key.SetValue("RPSPath", Path.GetFullPath(values("RPSPath")))
+			key.SetValue("Icon", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "blank.ico"))
+		End Using
+		Directory.CreateDirectory(Path.Combine(values("RPSPath"), "Lib"))
 
+		Dim comm As Object = Nothing
 		Select Case job
 			Case "connect", "shutdown-force"
 				AddStep("CommStartup", Function() comm.CommStartup())
@@ -61,10 +65,15 @@ Public Module Program
 			AddStep("CommShutdown", Function() comm.CommShutdown())
 		End If
 
+		' Under Mono, CreateObject finds a managed class by its ProgIdAttribute in the dlls beside
+		' the exe; there is no COM registration to go through.
+		comm = CreateObject("clsCommunication_NET.clsCommunication")
+		Say("created: " & comm.GetType().FullName & " from " & comm.GetType().Assembly.GetName().Name)
+
 		' A hidden form gives the callback a real window handle: Mono's Form.Show(owner) fails on a
 		' handle that belongs to no control (IntPtr.Zero).
 		mOwner = New Form With {.ShowInTaskbar = False, .Text = "ExampleHost"}
-		mOwner.CreateControl()
+		Dim ownerHandle As IntPtr = mOwner.Handle ' creates the window without showing it
 		mCallback = New HostCallback(mOwner)
 
 		Dim pif As New HostPif(values("pif"))

@@ -358,8 +358,8 @@ L1:
 
 #Region "Public Methods"
     ''' <summary>
-    ''' Fills the form from gSettings, shows it modally, and returns 2 in istatus when m_bIsCancel
-    ''' is set, else 1. Errors before ShowDialog are shown and logged, and the dialog still opens.
+    ''' Fills the form from gSettings, shows it modally, and returns 2 in istatus when the closing
+    ''' found no connection (m_iStatus), else 1. Errors before ShowDialog are shown and logged, and the dialog still opens.
     ''' </summary>
     Public Sub Display(ByRef istatus As Short)
         On Error GoTo L1
@@ -415,7 +415,7 @@ L0:
         System.Threading.Thread.Sleep(1000)
         Me.Close()
 
-        If m_bIsCancel Then
+        If m_iStatus = 2 Then
             istatus = 2
         Else
             istatus = 1
