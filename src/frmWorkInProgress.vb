@@ -153,6 +153,7 @@ L1:
         ' INPUT:    SendReceive -
         ' RETURN:   NA
         On Error GoTo L1
+        mMode = Mode
         ' Any mode other than receive or send uses the auto-sync title and animation.
         If Mode = eSyncMode.smRecv Then
             UpdateForm(GetMultiString(304), GetMultiString(303))
@@ -254,8 +255,6 @@ L1:
         Static x As Short
 
         On Error GoTo L3
-
-        mMode = gUpdateMode
 
         ' Only messages addressed to this form by name are handled.
         If msg.OwnerName <> Me.Name Then Exit Sub
