@@ -17,6 +17,7 @@ Public Module Program
 	Private mRunning As Boolean
 	Private mSettle As TimeSpan
 	Private mResult As Integer
+	Private mPif As HostPif
 
 	<STAThread()>
 	Public Function Main(ByVal args() As String) As Integer
@@ -78,6 +79,7 @@ Public Module Program
 
 		Dim pif As New HostPif(values("pif"))
 		If File.Exists(pif.Datfile) Then pif.LoadPIF(pif.Datfile)
+		mPif = pif
 		comm.Settings = New HostSettings(values)
 		comm.Pif = pif
 		comm.SetCallBack(mCallback)
@@ -144,6 +146,8 @@ Public Module Program
 		Catch ex As Exception
 			Say("error: " & ex.Message)
 		End Try
+		' The host keeps what the job left in its panel data (received blocks, the last history time).
+		mPif.SavePIF(mPif.Datfile)
 		Say("returned: " & s.Key & " = " & CStr(r))
 		If r <> 0 Then mResult = 1
 		mCallback.LastActivity = Now
