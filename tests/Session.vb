@@ -98,6 +98,8 @@ Friend Class Session
 	End Function
 
 	Public Sub Dispose() Implements IDisposable.Dispose
+		' A test may end with its session open: its heartbeat would go on through the next test's link.
+		If FQueue IsNot Nothing Then FQueue.HeartbeatEnabled(False)
 		For Each w As Timer In mWatches
 			w.Dispose()
 		Next
