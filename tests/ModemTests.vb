@@ -26,6 +26,8 @@ Public Class ModemTests
 			Environment.SetEnvironmentVariable("COMM_PORT_1", Nothing)
 			If Not mSocat.HasExited Then mSocat.Kill()
 			mSocat.WaitForExit()
+			File.Delete(PluginEnd) ' a killed socat leaves its links
+			File.Delete(PanelEnd)
 		End Sub
 	End Class
 
