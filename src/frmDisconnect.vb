@@ -99,7 +99,8 @@ Partial Friend Class frmDisconnect
         End If
 
         On Error Resume Next
-        ' Close raises Closed, which reports a cancel only when m_iStatus is DC_CANCEL.
+        ' Close disposes the hidden form, which raises Disposed; that reports a cancel only when
+        ' m_iStatus is DC_CANCEL.
         Close()
         Exit Sub
 
@@ -138,7 +139,7 @@ ErrorHandler:
 
     End Sub
 
-    Private Sub frmDisconnect_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Closed
+    Private Sub frmDisconnect_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Disposed
         On Error GoTo ErrorHandler
 
         ' Don't send a dialog event if unattended mode is on.
