@@ -681,7 +681,7 @@ ErrFailed:
     End Sub
 
     '------------------------------------------------------------------------------*
-    Private Sub frmMsgQueue_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Closed
+    Private Sub frmMsgQueue_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Disposed
         On Error GoTo ErrFailed
 
         Dim FForm As Form

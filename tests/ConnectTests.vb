@@ -43,8 +43,11 @@ Public Class ConnectTests
 				Session.Until(Function() False, 1)
 				f.Close()
 			End Sub)
+			' Unloading the queue shows that error; the user closes the box.
+			s.OnShown(Of Form)(Sub(f) If f.GetType().Name = "MessageBoxForm" Then f.Close())
+			Dim errorFile As String = gErrObj.AppErrorFile
 			Assert.Equal(0, s.Comm.CommStartup())
-			Assert.Contains("Error " & (vbObjectError + 25053) & " in clsNetwork.ProcessReceive()", IO.File.ReadAllText(gErrObj.AppErrorFile))
+			Assert.Contains("Error " & (vbObjectError + 25053) & " in clsNetwork.ProcessReceive()", IO.File.ReadAllText(errorFile))
 			Assert.False(s.PanelSaw("Passcode Verification"))
 			Assert.Contains("DS_CONNECT_ERROR", s.Host.Events)
 			Assert.DoesNotContain("GET_REV", s.Host.Events)

@@ -35,6 +35,10 @@ Public Class DisconnectTests
 			Assert.True(s.PanelSaw("goodbye force &HFF"))
 			Assert.Contains("PANEL_RESET", s.Host.Events)
 			Assert.True(Session.Until(Function() s.Host.Events.Contains("evRPSDisconnecting"), 10), String.Join(",", s.Host.Events))
+			' The queue is unloaded with its windows, and the session's objects are let go.
+			Assert.Null(FQueue)
+			Assert.Null(gCommControl)
+			Assert.Empty(FormsCollection.FormsList)
 			Assert.Null(gLog)
 			Assert.Null(gIntDiagsLog)
 		End Using
@@ -68,14 +72,20 @@ Public Class DisconnectTests
 			Using s As New Session(New Dictionary(Of String, String) From {{"sTimeOut", "1"}}, "--silent-after", "9")
 				s.OnShown(Of frmCommInterface)(Sub(f) f.cmdConnect.PerformClick())
 				s.OnShown(Of frmTime)(Sub(f) f.cmdOK.PerformClick())
-				Dim logged As Integer = If(IO.File.Exists(gErrObj.AppErrorFile), IO.File.ReadAllText(gErrObj.AppErrorFile).Length, 0)
+				' Unloading the queue shows the error that ended the session; the user closes the box.
+				s.OnShown(Of Form)(Sub(f) If f.GetType().Name = "MessageBoxForm" Then f.Close())
+				Dim errorFile As String = gErrObj.AppErrorFile
+				Dim logged As Integer = If(IO.File.Exists(errorFile), IO.File.ReadAllText(errorFile).Length, 0)
 				Assert.Equal(0, s.Comm.CommStartup())
 				Assert.True(Session.Until(Function() s.Host.Events.Contains("evRPSDisconnecting"), 20), String.Join(",", s.Host.Events))
 				SyncLock s.PanelLog
 					Assert.Equal(3, s.PanelLog.FindAll(Function(l) l.StartsWith("-> Keep Alive / Total CRC")).Count)
 				End SyncLock
 				Assert.True(s.PanelSaw("Panel Goodbye"))
-				Assert.Contains("Error " & (vbObjectError + 5025) & " in frmMsgQueue.tmrTimeout_Timer()", IO.File.ReadAllText(gErrObj.AppErrorFile).Substring(logged))
+				Assert.True(Session.Until(Function() FQueue Is Nothing, 10))
+				Dim errors As String = IO.File.ReadAllText(errorFile).Substring(logged)
+				Assert.Contains("Error " & (vbObjectError + 5025) & " in frmMsgQueue.tmrTimeout_Timer()", errors)
+				Assert.Contains("Error " & (vbObjectError + 5025) & " in frmMsgQueue.Form_Unload()", errors)
 			End Using
 		Finally
 			Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\RPS\Communications", "NumOfNaks", If(naks, "5"))
