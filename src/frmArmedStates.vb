@@ -74,12 +74,14 @@ ErrorHandler:
 	
 	Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
 		m_iStatus = 2
-		Me.Hide()
+		' Close ends ShowDialog without disposing the modal form, so Display can still read the
+		' choice (under Mono, Hide would leave the calling form disabled).
+		Me.Close()
 	End Sub
 	
 	Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
 		m_iStatus = 1
-		Me.Hide()
+		Me.Close()
 	End Sub
 	
 	Private Sub frmArmedStates_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load

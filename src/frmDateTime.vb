@@ -74,8 +74,9 @@ Friend Class frmDateTime
 	End Sub
 	
 	Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
-		' Hiding ends ShowDialog in Display, which then closes the form.
-		Me.Hide()
+		' Closing the modal form ends ShowDialog in Display (under Mono, Hide would leave the
+		' calling form disabled).
+		Me.Close()
 	End Sub
 	
 	Private Sub frmDateTime_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Closed

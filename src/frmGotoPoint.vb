@@ -111,7 +111,7 @@ L1:
         m_iStartIndex = CShort(((iReqIndex - 1) \ POINTS_PER_PAGE) * POINTS_PER_PAGE + 1)
         If m_iStartIndex > LAST_PAGE_START Then m_iStartIndex = LAST_PAGE_START
         m_iStatus = 1
-        Me.Hide()
+        Me.Close()
         Exit Sub
 L1:
         With gErrObj
@@ -148,8 +148,9 @@ L1:
     Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
 
         m_iStatus = 2
-        ' Hide keeps the form alive, so the caller can still read the cancel status.
-        Me.Hide()
+        ' Close ends ShowDialog without disposing the modal form, so Display can still read the
+        ' status (under Mono, Hide would leave the calling form disabled).
+        Me.Close()
 
     End Sub
 

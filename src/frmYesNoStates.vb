@@ -54,14 +54,14 @@ PROC_ERR:
 
 	Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
 		m_iStatus = MsgBoxResult.Cancel
-		' Hide rather than Close, so the form stays alive and the caller can still read the
-		' status.
-		Me.Hide()
+		' Close ends ShowDialog without disposing the modal form, so Display can still read the
+		' choice (under Mono, Hide would leave the calling form disabled).
+		Me.Close()
 	End Sub
 
 	Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOk.Click
 		m_iStatus = MsgBoxResult.Ok
-		Me.Hide()
+		Me.Close()
 	End Sub
 
 

@@ -85,13 +85,14 @@ LocalErrorHandler:
 	
 	Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
 		m_iStatus = vbCancel
-		' Hide ends ShowDialog without disposing, so Display can still read the checked option.
-		Me.Hide()
+		' Close ends ShowDialog without disposing the modal form, so Display can still read the
+		' choice (under Mono, Hide would leave the calling form disabled).
+		Me.Close()
 	End Sub
 	
 	Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOk.Click
 		m_iStatus = vbOK
-		Me.Hide()
+		Me.Close()
 	End Sub
 	
 	Private Sub frmOutputStates_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
