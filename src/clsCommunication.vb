@@ -325,6 +325,8 @@ ProcError:
 		Dim oForm_frmDiag As frmDiag
 		
 		oForm_frmDiag = New frmDiag
+		' The DiagRefresh timer refreshes the window held here (Closed sets it back to Nothing).
+		FDiag = oForm_frmDiag
 		
 		oForm_frmDiag.Display()
 		
