@@ -7,8 +7,8 @@ Partial Friend Class frmDiag
 	Inherits System.Windows.Forms.Form
 
 	''' <summary>
-	''' A dirty cell is sent with its parameter's position within its page as the flag index, not
-	''' with the cell's position, so positions on the second page also start at 1.
+	''' A dirty cell is sent with its flag's number as the flag index, not with the cell's position:
+	''' its parameter's position on the first page (1 to 19), 19 more on the second (20 to 38).
 	''' </summary>
 	Private Function SendFlagStatus() As Integer
 
@@ -84,7 +84,7 @@ Partial Friend Class frmDiag
                             DCell = DParam.DiagCells.Item(UB3)
                             With DCell
                                 If .Dirty Then
-                                    lValue = modEZDiagFunctions.SetEZInternalFlags(.Value, lDCellCount, Me, 5, False)
+                                    lValue = modEZDiagFunctions.SetEZInternalFlags(.Value, lDCellCount + 19, Me, 5, False)
                                     If lValue Then
                                         Err.Raise(vbObjectError + 5929, , , , )
                                     End If
