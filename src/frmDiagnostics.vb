@@ -84,10 +84,10 @@ Partial Friend Class frmDiag
                         Err.Raise(vbObjectError + 5402)
                     End If
                 End If
-            Case "Bypass Point", "Unbypass Point"
+            Case "Bypass Point", "UnBypass Point"
                 If msg.Name = "Bypass Point" Then
                     MakeCallback("ZONE_BYPASS")
-                ElseIf msg.Name = "Unbypass Point" Then
+                ElseIf msg.Name = "UnBypass Point" Then
                     MakeCallback("ZONE_UNBYPASS")
                 End If
                 If SSTab1.SelectedIndex = 2 Then
