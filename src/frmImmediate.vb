@@ -150,9 +150,9 @@ Friend Class frmImmediate
     Private Sub DebugRefresh(Optional ByRef lTotal As Integer = -1)
 
         Dim l1, l2, ltot As Integer
+        Dim sText As String = ""
 
         On Error Resume Next
-        txtDebug.Text = ""
         ltot = mCol.Count
 
         'Rewrite
@@ -166,8 +166,9 @@ Friend Class frmImmediate
         End If
 
         For l2 = l1 To ltot
-            txtDebug.Text = txtDebug.Text & mCol.Item(l2) & vbCrLf
+            sText = sText & mCol.Item(l2) & vbCrLf
         Next l2
+        txtDebug.Text = sText
 
         ' Moving the caret to the end scrolls the box to the latest message.
         txtDebug.SelectionStart = Len(txtDebug.Text)
