@@ -637,7 +637,7 @@ ErrFailed:
     End Sub
 
     '------------------------------------------------------------------------------*
-    Private Sub frmMsgQueue_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMsgQueue_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
         On Error GoTo ErrFailed
 
         'Set Panels Font the same as this form
