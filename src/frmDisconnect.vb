@@ -114,14 +114,14 @@ ErrorHandler:
 
     Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
         m_iStatus = EZ200_COMM_RC.DC_CANCEL
-        ' Hide rather than Close so ShowDialog returns while chkPanelReset stays readable in
-        ' Display.
-        Me.Hide()
+        ' DialogResult rather than Close so ShowDialog returns while chkPanelReset stays readable
+        ' in Display.
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
     Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
         m_iStatus = EZ200_COMM_RC.DC_OK
-        Me.Hide()
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
     Private Sub frmDisconnect_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load

@@ -155,7 +155,7 @@ PROC_ERR:
 
 		' The device link gets the negated total, so 90 minutes entered is stored as -90.
 		pMFU = CInt(-(TimeInMinutes))
-		Me.Hide()
+		Me.DialogResult = System.Windows.Forms.DialogResult.OK
 
 PROC_EXIT:
 		On Error Resume Next
