@@ -122,8 +122,11 @@ Public Module Program
 		For Each f As Form In mVisible.ToArray()
 			If Not f.Visible OrElse f.IsDisposed OrElse Not forms.Contains(f) Then mVisible.Remove(f) : Say("close: " & f.GetType().Name)
 		Next
-		If mVisible.Count > 0 Then mCallback.LastActivity = Now
-		If mRunning OrElse mVisible.Count > 0 OrElse Now - mCallback.LastActivity < mSettle Then Exit Sub
+		' The queue and immediate windows (registry SavedSettings\Debug and Immediate = Yes) stay open
+		' for the whole session; they don't hold back the next job.
+		Dim open As Integer = mVisible.FindAll(Function(f) f.GetType().Name <> "frmMsgQueue" AndAlso f.GetType().Name <> "frmImmediate").Count
+		If open > 0 Then mCallback.LastActivity = Now
+		If mRunning OrElse open > 0 OrElse Now - mCallback.LastActivity < mSettle Then Exit Sub
 		If mNext = mSteps.Count Then
 			Application.ExitThread()
 		Else
