@@ -253,6 +253,9 @@ ProcError:
 
         On Error GoTo ProcError
 
+        ' An error left over from the last session (the queue's unload lets the objects go before
+        ' the Goodbye that unloaded it has returned) is not reported again at this session's end.
+        lErrNumber = 0
         Call InitQueue()
 		Call InitImmediate()
 		

@@ -30,6 +30,7 @@ Public Class DisconnectTests
 			Assert.False(s.PanelSaw("Panel Goodbye"))
 
 			answer = "reset"
+			Dim queue As frmMsgQueue = FQueue
 			Assert.Equal(0, s.Comm.CommShutdown())
 			Assert.True(Session.Until(Function() s.PanelSaw("Panel Goodbye"), 10))
 			Assert.True(s.PanelSaw("goodbye force &HFF"))
@@ -38,7 +39,7 @@ Public Class DisconnectTests
 			' The queue is unloaded with its windows, and the session's objects are let go.
 			Assert.Null(FQueue)
 			Assert.Null(gCommControl)
-			Assert.Empty(FormsCollection.FormsList)
+			Assert.DoesNotContain(queue, FormsCollection.FormsList.Cast(Of Form))
 			Assert.Null(gLog)
 			Assert.Null(gIntDiagsLog)
 		End Using

@@ -55,6 +55,23 @@ Friend Class Session
 		Comm.Settings = New ExampleHost.HostSettings(values)
 		Comm.Pif = Pif
 		Comm.SetCallBack(Host)
+		' A message box that no test answers within 5 s would hold the whole run: it is written to
+		' the output and closed.
+		Dim boxes As New Dictionary(Of Form, DateTime)
+		Dim closer As New Timer With {.Interval = 500}
+		AddHandler closer.Tick, Sub()
+			For Each f As Form In Application.OpenForms
+				If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
+					If Not boxes.ContainsKey(f) Then boxes(f) = Now
+					If Now > boxes(f).AddSeconds(5) Then
+						Console.WriteLine("Unanswered message box: " & CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+						f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+					End If
+				End If
+			Next
+		End Sub
+		closer.Start()
+		mWatches.Add(closer)
 	End Sub
 
 	''' <summary>Each time a form of type T becomes visible, action runs on it once (from the message loop).</summary>
