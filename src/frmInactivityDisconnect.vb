@@ -104,12 +104,12 @@ ErrHandler:
 	
 	Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
 		m_iStatus = 6
-		Me.Hide()
+		Me.Close()
 	End Sub
 	
 	Private Sub cmdDisconnectNow_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdDisconnectNow.Click
 		m_iStatus = 3
-		Me.Hide()
+		Me.Close()
 	End Sub
 	
 	Private Sub frmInactivityDisconnect_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Closed
@@ -168,10 +168,10 @@ ErrHandler:
 			Beep()
 		ElseIf Me.pbCountDown.Value = 0 Then 
 			MakeCallback("PANEL_INACTIVITY", Nothing, Nothing)
-			' Status 7 means time ran out, 3 means disconnect now and 6 means cancel. Hide ends
-			' the ShowDialog call in Display.
+			' Status 7 means time ran out, 3 means disconnect now and 6 means cancel. Close ends
+			' the ShowDialog call in Display (under Mono, Hide would leave the other windows disabled).
 			m_iStatus = 7
-			Me.Hide()
+			Me.Close()
 		End If
 		
 		On Error Resume Next
