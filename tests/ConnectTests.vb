@@ -2,27 +2,15 @@ Imports System.Collections.Generic
 
 Public Class ConnectTests
 
-	''' <summary>Connect as a user does: Connect in the connection window, OK on the UTC offset.</summary>
-	Private Shared Sub Connect(ByVal s As Session)
-		s.OnShown(Of frmCommInterface)(Sub(f) f.cmdConnect.PerformClick())
-		s.OnShown(Of frmTime)(Sub(f) f.cmdOK.PerformClick())
-		Assert.Equal(0, s.Comm.CommStartup())
-	End Sub
-
 	<Fact>
 	Public Sub ConnectGoesThroughTheHandshakeAndEndsWithGoodbye()
 		Using s As New Session(Nothing)
-			Connect(s)
+			s.Connect()
 			Assert.True(Session.Until(Function() s.Host.Events.Contains("EventSyncCheckEnd"), 20), String.Join(",", s.Host.Events))
 			Assert.Equal(New String() {"SET_CONNECTION_TYPE", "SET_CONNECTION_TYPE", "GET_REV", "cpInProgress"}, s.Host.Events.GetRange(0, 4).ToArray())
 			' The version reply (3.2.5, 16 info bytes from 16) is in the PIF and its file.
-			Dim pif As New ExampleHost.HostPif(s.Pif.Datfile)
-			pif.LoadPIF(s.Pif.Datfile)
-			Dim v As Object = Nothing
-			pif.GetParam(0, 0, 4, v)
-			Assert.Equal("0005", CStr(v))
-			pif.GetParam(0, 0, 6, v)
-			Assert.Equal("016017018019", CStr(v))
+			Assert.Equal("0005", s.SavedParam(0, 0, 4))
+			Assert.Equal("016017018019", s.SavedParam(0, 0, 6))
 			Assert.True(s.PanelSaw("Change Panel Date"))
 
 			s.OnShown(Of frmDisconnect)(Sub(f) f.cmdOK.PerformClick())
@@ -58,7 +46,7 @@ Public Class ConnectTests
 	Public Sub AReplyWithABadCrcIsRejectedAndTheRequestSentAgain()
 		' The fourth request is Get Version Information.
 		Using s As New Session(Nothing, "--bad-crc", "4")
-			Connect(s)
+			s.Connect()
 			Assert.True(Session.Until(Function() s.Host.Events.Contains("EventSyncCheckEnd"), 20), String.Join(",", s.Host.Events))
 			SyncLock s.PanelLog
 				Assert.Equal(2, s.PanelLog.FindAll(Function(l) l.StartsWith("-> Get Version Information")).Count)

@@ -119,9 +119,7 @@ Public Class ConnectWindowTests
 		End Using
 		Try
 			Using s As New Session(Nothing)
-				s.OnShown(Of frmCommInterface)(Sub(f) f.cmdConnect.PerformClick())
-				s.OnShown(Of frmTime)(Sub(f) f.cmdOK.PerformClick())
-				Assert.Equal(0, s.Comm.CommStartup())
+				s.Connect()
 				Assert.True(Session.Until(Function() s.Host.Events.Contains("EventSyncCheckEnd"), 20), String.Join(",", s.Host.Events))
 				Dim before As Integer = PanelCount(s, "Keep Alive")
 				Assert.True(Session.Until(Function() PanelCount(s, "Keep Alive") >= before + 3, 5))

@@ -18,9 +18,7 @@ Public Class DiagTests
 		For i As Integer = 0 To 7
 			s.Pif.SetParam(41, i, 1, "Output " & (i + 1))
 		Next
-		s.OnShown(Of frmCommInterface)(Sub(f) f.cmdConnect.PerformClick())
-		s.OnShown(Of frmTime)(Sub(f) f.cmdOK.PerformClick())
-		Assert.Equal(0, s.Comm.CommStartup())
+		s.Connect()
 		Assert.True(Session.Until(Function() s.Host.Events.Contains("EventSyncCheckEnd"), 20), String.Join(",", s.Host.Events))
 		s.OnShown(Of frmDiag)(Sub(f)
 			Try
@@ -78,11 +76,7 @@ Public Class DiagTests
 				Assert.Equal(GetMultiString(380), f.vsWireless.TextMatrix(2, 1))
 				Assert.Equal(GetMultiString(379), f.vsWireless.TextMatrix(3, 1))
 			End Sub)
-			Dim pif As New ExampleHost.HostPif(s.Pif.Datfile)
-			pif.LoadPIF(s.Pif.Datfile)
-			Dim v As Object = Nothing
-			pif.GetParam(0, 0, 6, v)
-			Assert.Equal("016017018019", CStr(v))
+			Assert.Equal("016017018019", s.SavedParam(0, 0, 6))
 		End Using
 	End Sub
 

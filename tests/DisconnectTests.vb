@@ -4,9 +4,7 @@ Public Class DisconnectTests
 
 	''' <summary>Connect as a user does: Connect in the connection window, OK on the UTC offset; waits for the sync check.</summary>
 	Private Shared Sub Connect(ByVal s As Session)
-		s.OnShown(Of frmCommInterface)(Sub(f) f.cmdConnect.PerformClick())
-		s.OnShown(Of frmTime)(Sub(f) f.cmdOK.PerformClick())
-		Assert.Equal(0, s.Comm.CommStartup())
+		s.Connect()
 		Assert.True(Session.Until(Function() s.Host.Events.Contains("EventSyncCheckEnd"), 20), String.Join(",", s.Host.Events))
 	End Sub
 

@@ -40,9 +40,7 @@ Public Class HistoryTests
 	Private Shared Function Connect(ByVal s As Session) As RecordKeeper
 		Dim keeper As New RecordKeeper(s.Host)
 		s.Comm.SetCallBack(keeper)
-		s.OnShown(Of frmCommInterface)(Sub(f) f.cmdConnect.PerformClick())
-		s.OnShown(Of frmTime)(Sub(f) f.cmdOK.PerformClick())
-		Assert.Equal(0, s.Comm.CommStartup())
+		s.Connect()
 		Assert.True(Session.Until(Function() s.Host.Events.Contains("EventSyncCheckEnd"), 20), String.Join(",", s.Host.Events))
 		Return keeper
 	End Function

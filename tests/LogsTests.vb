@@ -4,13 +4,6 @@ Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 
 Public Class LogsTests
 
-	''' <summary>Connect as a user does: Connect in the connection window, OK on the UTC offset.</summary>
-	Private Shared Sub Connect(ByVal s As Session)
-		s.OnShown(Of frmCommInterface)(Sub(f) f.cmdConnect.PerformClick())
-		s.OnShown(Of frmTime)(Sub(f) f.cmdOK.PerformClick())
-		Assert.Equal(0, s.Comm.CommStartup())
-	End Sub
-
 	Private Shared Function Count(ByVal lines As IEnumerable(Of String), ByVal test As Func(Of String, Boolean)) As Integer
 		Dim n As Integer
 		For Each l As String In lines
@@ -24,7 +17,7 @@ Public Class LogsTests
 		' A session an earlier test left open keeps its log, which a new connect would go on using.
 		If gLog IsNot Nothing Then gLog.CloseLog() : gLog = Nothing
 		Using s As New Session(Nothing)
-			Connect(s)
+			s.Connect()
 			Assert.True(Session.Until(Function() s.Host.Events.Contains("EventSyncCheckEnd"), 20), String.Join(",", s.Host.Events))
 			s.OnShown(Of frmDisconnect)(Sub(f) f.cmdOK.PerformClick())
 			Assert.Equal(0, s.Comm.CommShutdown())
@@ -67,7 +60,7 @@ Public Class LogsTests
 			' The panel answers the nine requests up to Change Panel Date; Request Total CRC then
 			' waits for its reply (30 s before a retry).
 			Using s As New Session(New Dictionary(Of String, String) From {{"sTimeOut", "30"}}, "--silent-after", "9")
-				Connect(s)
+				s.Connect()
 				Assert.True(Session.Until(Function() s.PanelSaw("(silent)"), 20), String.Join(",", s.Host.Events))
 				Dim q As frmMsgQueue = FQueue
 				Dim labels As New Dictionary(Of String, String)

@@ -68,13 +68,8 @@ Public Class ModemTests
 			Assert.True(s.PanelSaw("<- ACK Passcode Verification"))
 			Assert.False(s.PanelSaw("Get Challenge"))
 			Assert.Contains("GET_REV", s.Host.Events)
-			Dim pif As New ExampleHost.HostPif(s.Pif.Datfile)
-			pif.LoadPIF(s.Pif.Datfile)
-			Dim v As Object = Nothing
-			pif.GetParam(0, 0, 4, v)
-			Assert.Equal("0005", CStr(v))
-			pif.GetParam(0, 0, 6, v)
-			Assert.Equal("016017018019", CStr(v))
+			Assert.Equal("0005", s.SavedParam(0, 0, 4))
+			Assert.Equal("016017018019", s.SavedParam(0, 0, 6))
 		End Sub)
 	End Sub
 

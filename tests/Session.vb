@@ -74,6 +74,22 @@ Friend Class Session
 		mWatches.Add(closer)
 	End Sub
 
+	''' <summary>Connect as a user does: Connect in the connection window, OK on the UTC offset.</summary>
+	Public Sub Connect()
+		OnShown(Of frmCommInterface)(Sub(f) f.cmdConnect.PerformClick())
+		OnShown(Of frmTime)(Sub(f) f.cmdOK.PerformClick())
+		Assert.Equal(0, Comm.CommStartup())
+	End Sub
+
+	''' <summary>A parameter of the PIF as its file holds it (what the plug-in saved).</summary>
+	Public Function SavedParam(ByVal param As Integer, ByVal index As Integer, ByVal field As Integer) As String
+		Dim saved As New ExampleHost.HostPif(Pif.Datfile)
+		saved.LoadPIF(Pif.Datfile)
+		Dim v As Object = Nothing
+		saved.GetParam(param, index, field, v)
+		Return CStr(v)
+	End Function
+
 	''' <summary>Each time a form of type T becomes visible, action runs on it once (from the message loop).</summary>
 	Public Sub OnShown(Of T As Form)(ByVal action As Action(Of T))
 		Dim seen As New List(Of Form)
