@@ -33,7 +33,7 @@ Friend Class Session
 			If e.Data IsNot Nothing Then SyncLock PanelLog : PanelLog.Add(e.Data) : End SyncLock
 		End Sub
 		Panel.BeginOutputReadLine()
-		Until(Function() PanelLog.Count > 0, 20)
+		If Not Until(Function() PanelLog.Count > 0, 60) Then Throw New TimeoutException("the panel stand-in did not start")
 
 		Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\RPS\Setup")
 			key.SetValue("RPSPath", Dir)
@@ -41,7 +41,7 @@ Friend Class Session
 		End Using
 		Dim values As New Dictionary(Of String, String) From {
 			{"sOneTimeCode", "5"}, {"sRemoteHost", "127.0.0.1"}, {"sRemotePort", CStr(port)}, {"sTempPasscode", "123456"},
-			{"ProductID", "3B"}, {"sTimeOut", "3"}, {"EncryptionType", "0"}, {"sEncryptionKey", ""},
+			{"ProductID", "3B"}, {"sTimeOut", "10"}, {"EncryptionType", "0"}, {"sEncryptionKey", ""},
 			{"CommPort", "1"}, {"InitString", "ATZ"}, {"ResetString", "ATZ"}, {"sDataPhone", ""}, {"sVoicePhone", ""},
 			{"DataBits", "8"}, {"Parity", "N"}, {"StopBits", "1"}, {"sPostDialString", ""}, {"lPanelType", "59"},
 			{"szPanelGUID", "{00000000-0000-0000-0000-000000000000}"}, {"sPanelName", "Test panel"}, {"Remote", "False"}}
@@ -131,7 +131,10 @@ Friend Class Session
 	End Function
 
 	Public Sub Dispose() Implements IDisposable.Dispose
-		' A test may end with its session open: its heartbeat would go on through the next test's link.
+		' A test that ends right after CommShutdown leaves the Goodbye's reply to be handled: handled in
+		' the next test, it would close that test's queue. A test may also end with its session open:
+		' its heartbeat would go on through the next test's link.
+		If PanelSaw("Panel Goodbye") Then Until(Function() FQueue Is Nothing, 5)
 		If FQueue IsNot Nothing Then FQueue.HeartbeatEnabled(False)
 		For Each w As Timer In mWatches
 			w.Dispose()
