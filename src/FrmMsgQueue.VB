@@ -637,50 +637,6 @@ ErrFailed:
     End Sub
 
     '------------------------------------------------------------------------------*
-    Private Sub frmMsgQueue_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
-        On Error GoTo ErrFailed
-
-        'Set Panels Font the same as this form
-        Dim sFont As RPSFont.clsFont
-        sFont = New RPSFont.clsFont
-        sFont.SetFont(Controls)
-
-        lErrNumber = 0
-        m_bError = False
-        lstWorkQueue.Items.Clear()
-        lstCurrentMsg.Items.Clear()
-        lstLastSentMsg.Items.Clear()
-
-        CQueue = New MsgQ.clsMsgQueue
-        With CQueue
-            .InactivityTimeout = gInactivityTimeout
-            m_szWorkQueueGUID = .WorkQueueGUID
-            m_szCurrentMsgGUID = .CurrentMsgGUID
-            m_szLastSentMsgGUID = .LastSentMsgGUID
-            DiagRefreshTimer = .DiagRefreshTimer
-            HeartbeatTimer = .HeartbeatTimer
-            TimeoutTimer = .TimeoutTimer
-            WorkerTimer = .WorkerTimer
-        End With
-
-        'Set timer Interval on new Diag queue
-        DiagRefreshTimer.Interval = gDiagRefreshInterval
-        HeartbeatTimer.Interval = gHeartBeatInterval
-
-ExitProc:
-        On Error Resume Next
-        Exit Sub
-
-ErrFailed:
-        gErrObj.Add(Err.Number.ToString, "", "", 0, Today, TimeOfDay, -1, mcMODULE_NAME, "Form_Load()", "", 0, "", "", gWarningLevel, "")
-        gErrObj.AddlText = ""
-        gErrObj.LogError()
-        gErrObj.Clear()
-
-        Resume ExitProc
-    End Sub
-
-    '------------------------------------------------------------------------------*
     Private Sub frmMsgQueue_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Disposed
         On Error GoTo ErrFailed
 

@@ -359,7 +359,8 @@ L1:
 #Region "Public Methods"
     ''' <summary>
     ''' Fills the form from gSettings, shows it modally, and returns 2 in istatus when the closing
-    ''' found no connection (m_iStatus), else 1. Errors before ShowDialog are shown and logged, and the dialog still opens.
+    ''' found no connection (m_iStatus), else 1. Errors before ShowDialog are shown and logged, and
+    ''' the dialog still opens.
     ''' </summary>
     Public Sub Display(ByRef istatus As Short)
         On Error GoTo L1
