@@ -131,10 +131,10 @@ Friend Class Session
 	End Function
 
 	Public Sub Dispose() Implements IDisposable.Dispose
-		' A test that ends right after CommShutdown leaves the Goodbye's reply to be handled: handled in
-		' the next test, it would close that test's queue. A test may also end with its session open:
-		' its heartbeat would go on through the next test's link.
-		If PanelSaw("Panel Goodbye") Then Until(Function() FQueue Is Nothing, 5)
+		' A test that ends right after CommShutdown leaves the Goodbye to be sent or its reply to be
+		' handled: in the next test, that would go through the next test's link or close its queue.
+		' A test may also end with its session open: its heartbeat would go on the same way.
+		If PanelSaw("Panel Goodbye") OrElse Host.Events.Contains("e_COMEVTDisconnectValidate") Then Until(Function() FQueue Is Nothing, 5)
 		If FQueue IsNot Nothing Then FQueue.HeartbeatEnabled(False)
 		For Each w As Timer In mWatches
 			w.Dispose()
