@@ -261,10 +261,29 @@ Public Class HostPif
 		End Get
 	End Property
 
-	' An unknown parameter leaves Value as it is.
+	' A parameter that the file does not hold answers with a new panel's value; an unknown one
+	' leaves Value as it is.
 	Public Function GetParam(ByVal ParamID As Integer, ByVal Index As Integer, ByVal Field As Integer, ByRef Value As Object) As Integer Implements IPifDef.GetParam
-		If mParams.ContainsKey(ParamID & "," & Index & "," & Field) Then Value = mParams(ParamID & "," & Index & "," & Field)
+		If mParams.ContainsKey(ParamID & "," & Index & "," & Field) Then
+			Value = mParams(ParamID & "," & Index & "," & Field)
+		ElseIf NewPanelValue(ParamID, Field) IsNot Nothing Then
+			Value = NewPanelValue(ParamID, Field)
+		End If
 		Return 0
+	End Function
+
+	' A new panel's data: no point, output or area names (40, 41, 50), no low-signal setting (52),
+	' every block stamped 1 January 2000 00:00 (43: month, day, year, hour, minute in hex), no
+	' auto-sync and a 5 s per-character reply timeout (55), no event read yet (56), UTC (57, 58).
+	Private Shared Function NewPanelValue(ByVal ParamID As Integer, ByVal Field As Integer) As Object
+		Select Case ParamID
+			Case 40, 41, 50 : Return ""
+			Case 43 : Return "010107D00000"
+			Case 55 : Return If(Field = 5, 5, 0)
+			Case 52, 57, 58 : Return 0
+			Case 56 : Return "00000000"
+		End Select
+		Return Nothing
 	End Function
 
 	Public Function SetParam(ByVal ParamID As Integer, ByVal Index As Integer, ByVal Field As Integer, ByVal Value As Object) As Integer Implements IPifDef.SetParam

@@ -6,14 +6,13 @@ Public Class DiagTests
 	''' <summary>
 	''' Connects as ConnectTests does, then DiagStartup: work runs on the diagnostics window as a
 	''' user would use it, then Done closes it and the link is shut down. The host's PIF names the
-	''' points (40) and outputs (41) and holds each point's low-signal setting (52), which the
-	''' Points tab reads for every enabled point.
+	''' points (40) and outputs (41); each point's low-signal setting (52), which the Points tab
+	''' reads for every enabled point, is a new panel's.
 	''' </summary>
 	Private Shared Sub RunDiag(ByVal s As Session, ByVal work As Action(Of frmDiag))
 		Dim failure As Exception = Nothing
 		For i As Integer = 0 To 31
 			s.Pif.SetParam(40, i, 1, "Point " & (i + 1))
-			s.Pif.SetParam(52, i, 1, "0")
 		Next
 		For i As Integer = 0 To 7
 			s.Pif.SetParam(41, i, 1, "Output " & (i + 1))
@@ -140,6 +139,7 @@ Public Class DiagTests
 				f.cmdGotoIndex.PerformClick()
 				Assert.True(Session.Until(Function() f.vsPointsStat.TextMatrix(1, 8) = "Point 16", 10))
 				Assert.Equal("9", f.vsPointsStat.TextMatrix(0, 1))
+				Assert.InRange(Count(s, "Get Point Status"), 3, 6)
 			End Sub)
 		End Using
 	End Sub

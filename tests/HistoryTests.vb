@@ -116,6 +116,30 @@ Public Class HistoryTests
 		End Using
 	End Sub
 
+	''' <summary>On a session that is not the panel's first, Current events with no read time in
+	''' the host's panel data reads from the start.</summary>
+	<Fact>
+	Public Sub CurrentEventsWithNoReadTimeBringsEveryEvent()
+		Using s As New Session(Nothing)
+			s.Connect()
+			s.OnShown(Of frmDisconnect)(Sub(f) f.cmdOK.PerformClick())
+			Assert.Equal(0, s.Comm.CommShutdown())
+			Assert.True(Session.Until(Function() FQueue Is Nothing, 10))
+			' The host creates the plug-in anew for the next session.
+			Dim comm As New NET_CommEz200.clsCommunication With {.Settings = gSettings, .Pif = s.Pif}
+			Dim keeper As New RecordKeeper(s.Host)
+			comm.SetCallBack(keeper)
+			Dim start As Integer = s.Host.Events.Count
+			Assert.Equal(0, comm.CommStartup())
+			Assert.True(Session.Until(Function() s.Host.Events.LastIndexOf("EventSyncCheckEnd") >= start, 20), String.Join(",", s.Host.Events))
+			start = s.Host.Events.Count
+			ReadHistory(s, False)
+			Assert.Equal(New String() {"DSC_DISPLAY_MODE", "HISTORY_CURRENT", "DSC_EVENT_RECEIVED", "DSC_EVENT_RECEIVED", "HISTORY_END", "DSC_EXIT_MODE"},
+				s.Host.Events.GetRange(start, s.Host.Events.Count - start).ToArray())
+			Assert.Equal(24, keeper.Records.Count)
+		End Using
+	End Sub
+
 	<Fact>
 	Public Sub CancelWaitsForTheOutstandingReplyAndAsksNoMore()
 		Using s As New Session(Nothing)

@@ -33,11 +33,10 @@ Public Class ModemTests
 
 	''' <summary>
 	''' Connect type 0 (Automatic) on port 1, as a user does: Connect, OK on the UTC offset. The
-	''' PIF gives the per-character timeout of the modem frames (55/0/5).
+	''' per-character timeout of the modem frames (55/0/5) is a new panel's.
 	''' </summary>
 	Private Shared Sub Connect(ByVal check As Action(Of Session), ParamArray panelArgs() As String)
 		Using l As New Line, s As New Session(New Dictionary(Of String, String) From {{"sOneTimeCode", "0"}, {"sDataPhone", "5551234"}}, Serial(l, panelArgs))
-			s.Pif.SetParam(55, 0, 5, 5)
 			s.OnShown(Of frmCommInterface)(Sub(f) f.cmdConnect.PerformClick())
 			s.OnShown(Of frmTime)(Sub(f) f.cmdOK.PerformClick())
 			' A failed connect shows its error in a message box; closing it lets the test fail.
