@@ -163,6 +163,7 @@ Partial Class frmCommInterface
         Me.cmbBaudRate.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmbBaudRate.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cmbBaudRate.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.cmbBaudRate.Items.AddRange(New Object() {"2400", "300", "4800", "9600", "14400"})
         Me.cmbBaudRate.Location = New System.Drawing.Point(324, 102)
         Me.cmbBaudRate.Name = "cmbBaudRate"
         Me.cmbBaudRate.RightToLeft = System.Windows.Forms.RightToLeft.No

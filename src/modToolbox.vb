@@ -476,7 +476,7 @@ HandleMessagingError:
 
 		rMFU = 0 - rMFU
 
-		result = CInt(rMFU - pMFU)
+		result = CInt(rMFU + pMFU)
 		If (panel_DST = 1 And rps_DST = -1) Or (panel_DST = 0 And rps_DST = 0) Then
 			dpmfr = result
 		ElseIf (panel_DST = 1) And (rps_DST = 0) Then

@@ -32,13 +32,18 @@ Public Class ModemTests
 	End Class
 
 	''' <summary>
-	''' Connect type 0 (Automatic) on port 1, as a user does: Connect, OK on the UTC offset. The
-	''' PIF gives the per-character timeout of the modem frames (55/0/5).
+	''' A connect of the given type on port 1, as a user does: the type, Connect (for Modem dial,
+	''' 2, then the Modem button), OK on the UTC offset. The PIF gives the per-character timeout of
+	''' the modem frames (55/0/5).
 	''' </summary>
-	Private Shared Sub Connect(ByVal check As Action(Of Session), ParamArray panelArgs() As String)
+	Private Shared Sub Connect(ByVal type As Integer, ByVal check As Action(Of Session), ParamArray panelArgs() As String)
 		Using l As New Line, s As New Session(New Dictionary(Of String, String) From {{"sOneTimeCode", "0"}, {"sDataPhone", "5551234"}}, Serial(l, panelArgs))
 			s.Pif.SetParam(55, 0, 5, 5)
-			s.OnShown(Of frmCommInterface)(Sub(f) f.cmdConnect.PerformClick())
+			s.OnShown(Of frmCommInterface)(Sub(f)
+				f.cmbConnect.SelectedIndex = type
+				f.cmdConnect.PerformClick()
+				If type = 2 Then f.cmdModemdial.PerformClick()
+			End Sub)
 			s.OnShown(Of frmTime)(Sub(f) f.cmdOK.PerformClick())
 			' A failed connect shows its error in a message box; closing it lets the test fail.
 			s.OnShown(Of Form)(Sub(f) If f.GetType().Name = "MessageBoxForm" Then f.Close())
@@ -62,7 +67,7 @@ Public Class ModemTests
 
 	<Fact>
 	Public Sub AnAutomaticConnectOverTheModemEndsConnected()
-		Connect(Sub(s)
+		Connect(0, Sub(s)
 			' Dialled with the tone groups, then straight to the passcode: no challenge.
 			Assert.True(s.PanelSaw("-> ATDT5551234,#*#,#*#,#*#,#*#,#*#,#*#"))
 			Assert.True(s.PanelSaw("<- ACK Passcode Verification"))
@@ -70,6 +75,20 @@ Public Class ModemTests
 			Assert.Contains("GET_REV", s.Host.Events)
 			Assert.Equal("0005", s.SavedParam(0, 0, 4))
 			Assert.Equal("016017018019", s.SavedParam(0, 0, 6))
+			Assert.Equal(" 1200,N, 8, 1", CType(gCommControl, clsModem).CommControl.Settings)
+		End Sub)
+	End Sub
+
+	<Fact>
+	Public Sub AModemDialConnectOpensThePortAt9600()
+		Dim logged As Func(Of Long) = Function() If(File.Exists("Comm.err"), New FileInfo("Comm.err").Length, 0)
+		Dim before As Long = logged()
+		Connect(2, Sub(s)
+			' A voice call to the number, then the Modem button dials the panel.
+			Assert.True(s.PanelSaw("-> ATDT5551234;"))
+			Assert.True(s.PanelSaw("<- ACK Passcode Verification"))
+			Assert.Equal(" 9600,N, 8, 1", CType(gCommControl, clsModem).CommControl.Settings)
+			Assert.Equal(before, logged())
 		End Sub)
 	End Sub
 
@@ -80,7 +99,7 @@ Public Class ModemTests
 		Try
 			WriteToRegistry("RPS", "Communications", "NumOfRetryForModemBusy", "1")
 			WriteToRegistry("RPS", "Communications", "WaitTimeForModemBusy", "1")
-			Connect(Sub(s)
+			Connect(0, Sub(s)
 				Assert.True(s.PanelSaw("<- BUSY"))
 				SyncLock s.PanelLog
 					Assert.Equal(2, s.PanelLog.FindAll(Function(x) x.StartsWith("-> ATDT")).Count)

@@ -49,6 +49,15 @@ Public Class SyncTests
 		Assert.Equal(0, s.Comm.CommStartup())
 	End Sub
 
+	''' <summary>How many minutes ahead of UTC the stand-in's clock was set.</summary>
+	Private Shared Function ClockAhead(ByVal s As Session) As Double
+		Dim clock As String
+		SyncLock s.PanelLog
+			clock = s.PanelLog.Find(Function(l) l.Contains("panel clock set to "))
+		End SyncLock
+		Return (Date.Parse(clock.Substring(clock.IndexOf(" to ") + 4)) - Date.UtcNow).TotalMinutes
+	End Function
+
 	<Fact>
 	Public Sub AReceiveBringsThePanelsChangedBlocksIntoThePif()
 		Dim panel() As Byte = Image()
@@ -61,21 +70,16 @@ Public Class SyncTests
 				warned = True
 				f.cmdOK.PerformClick()
 			End Sub)
-			' The UTC offset -01:30 makes the panel clock UTC + 90 minutes.
-			Start(s, Function(f) f.optRecvPanel, "-01", "30")
+			' The UTC offset -03:30 makes the panel clock UTC - 210 minutes.
+			Start(s, Function(f) f.optRecvPanel, "-03", "30")
 			Assert.True(Session.Until(Function() s.Host.Events.Contains("RECV_END"), 30), String.Join(",", s.Host.Events))
 
 			Dim v As Object = Nothing
 			s.Pif.GetParam(57, 0, 1, v)
-			Assert.Equal("90", CStr(v))
+			Assert.Equal("210", CStr(v))
 			s.Pif.GetParam(58, 0, 1, v)
 			Assert.Equal(1, CInt(v))
-			Dim clock As String
-			SyncLock s.PanelLog
-				clock = s.PanelLog.Find(Function(l) l.Contains("panel clock set to "))
-			End SyncLock
-			clock = clock.Substring(clock.IndexOf(" to ") + 4)
-			Assert.InRange((Date.Parse(clock) - Date.UtcNow.AddMinutes(90)).TotalMinutes, -2, 2)
+			Assert.InRange(ClockAhead(s) + 210, -2, 2)
 
 			Assert.True(warned)
 			' Block 8 is read once for its wireless data, then 8 and 20 are received.
@@ -84,6 +88,15 @@ Public Class SyncTests
 			Assert.Equal(panel, s.Pif.PifContents)
 			Assert.Equal(panel, File.ReadAllBytes(Path.Combine(gRPSInstalledPath, "tempdat.000")).Take(4096).ToArray())
 			Assert.Contains("deRecieve", s.Host.Events)
+		End Using
+	End Sub
+
+	<Fact>
+	Public Sub APositiveUtcOffsetPutsThePanelClockAheadOfUtc()
+		Using s As New Session(Nothing)
+			Start(s, Function(f) f.optNoUpdate, "03", "45")
+			Assert.True(Session.Until(Function() s.Host.Events.Contains("EventSyncCheckEnd"), 30), String.Join(",", s.Host.Events))
+			Assert.InRange(ClockAhead(s) - 225, -2, 2)
 		End Using
 	End Sub
 
