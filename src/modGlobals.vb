@@ -653,8 +653,8 @@ Disconnect_Error:
             UpdatePanelEventForm((FWarning.chkNewEventLevel))
         Else
             ' When the event form is not open, nothing is shown here; the warning timer on FQueue
-            ' is enabled instead.
-            If Not FQueue Is Nothing Then
+            ' is enabled instead, once the connect has ended (FComm is let go).
+            If Not FQueue Is Nothing And FComm Is Nothing Then
                 'see if the popup comes up before sub is called
                 FQueue.tmrWarning.Enabled = True
             End If

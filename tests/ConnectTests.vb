@@ -20,6 +20,27 @@ Public Class ConnectTests
 		End Using
 	End Sub
 
+	''' <summary>A panel that has new events when the call comes in: the connect ends as usual,
+	''' then the new-events window opens, and Continue resets the alert.</summary>
+	<Fact>
+	Public Sub NewEventsAtTheConnectAreShownOnceTheConnectHasEnded()
+		Using s As New Session(Nothing, "--new-events")
+			Dim returned, shown As Boolean
+			s.OnShown(Of frmPanelEventWarning)(Sub(f)
+				shown = True
+				Assert.True(returned)
+				GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f.lblContinue, New Object() {EventArgs.Empty})
+			End Sub)
+			s.Connect()
+			returned = True
+			Assert.Contains("cpInProgress", s.Host.Events)
+			Assert.True(Session.Until(Function() s.PanelSaw("reset event alert modifier 0"), 20), String.Join(",", s.Host.Events))
+			Assert.True(shown)
+			s.OnShown(Of frmDisconnect)(Sub(f) f.cmdOK.PerformClick())
+			Assert.Equal(0, s.Comm.CommShutdown())
+		End Using
+	End Sub
+
 	<Fact>
 	Public Sub AWrongPasscodeIsRefused()
 		Using s As New Session(New Dictionary(Of String, String) From {{"sTempPasscode", "654321"}})
