@@ -109,7 +109,6 @@ ErrorHandler:
 		' If a string lookup fails, that property keeps its designer value.
 		On Error Resume Next
 		
-		Me.Text = GetMultiString(334)
 		Frame1.Text = GetMultiString(335)
 		optStates(1).Text = GetMultiString(1791)
 		' Display reads these tags in "code,label" form after the dialog closes.

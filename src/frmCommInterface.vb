@@ -1801,7 +1801,7 @@ L1:
                 ' parameters 2, 3 and 4.
                 Dim lOutVal(3) As String
                 For iCounter As Short = 22 To 25
-                    If Len(Data(iCounter)) < 2 Then
+                    If Len(CStr(Data(iCounter))) < 2 Then
                         lOutVal(iCounter - 22) = "0" & Data(iCounter)
                     Else
                         lOutVal(iCounter - 22) = Data(iCounter)
@@ -1817,7 +1817,7 @@ L1:
                 For iCounter As Short = 26 To 38 Step 4
                     szData = ""
                     For I As Short = 0 To 3
-                        If (Len(Data(iCounter + I)) < 2) Then
+                        If (Len(CStr(Data(iCounter + I))) < 2) Then
                             szData = szData & "0" & Data(iCounter + I)
                         Else
                             szData = szData & Data(iCounter + I)

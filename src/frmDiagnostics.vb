@@ -119,15 +119,15 @@ Partial Friend Class frmDiag
                     MsgBox(GetMultiString(1835), VB.MsgBoxStyle.OkOnly, GetMultiString(1834))
                 End If
             Case "Get Version Information"
-                ' Each version field is four consecutive elements, and any element shorter than
-                ' two characters gets a leading "0". z takes the values 26, 30, 34 and 38, so
+                ' Each version field is four consecutive elements, and any element written with
+                ' fewer than two digits gets a leading "0". z takes the values 26, 30, 34 and 38, so
                 ' elements 26 to 41 are read. They are stored as parameters (z - 2) / 4, which
                 ' gives 6, 7, 8 and 9.
                 z = 26
                 Do
                     szText = ""
                     For y = 0 To 3
-                        If Len(i(z + y)) < 2 Then
+                        If Len(CStr(i(z + y))) < 2 Then
                             szText = szText & "0" & i(z + y)
                         Else
                             szText = szText & i(z + y)

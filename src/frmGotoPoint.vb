@@ -128,7 +128,9 @@ L1:
         If txtValue.Text = "" Or IsNumber(txtValue.Text, -1, -1) Then
             sPrev_Val = txtValue.Text
         Else
+            Dim iPos As Integer = txtValue.SelectionStart - Len(txtValue.Text) + Len(sPrev_Val)
             txtValue.Text = sPrev_Val
+            txtValue.SelectionStart = iPos
             Beep()
         End If
     End Sub

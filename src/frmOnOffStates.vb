@@ -154,8 +154,6 @@ PROC_ERR:
         ' Any caption whose text lookup fails keeps its designer text.
         On Error Resume Next
 
-        Me.Text = GetMultiString(538)
-
 		optStates(0).Text = GetMultiString(539)
 		' Option 0 returns code 2, not the designer's 0. Display reads the code from the first
 		' character of the Tag and the text from the third character on, so codes must stay one

@@ -8,9 +8,12 @@ Public Class ConnectTests
 			s.Connect()
 			Assert.True(Session.Until(Function() s.Host.Events.Contains("EventSyncCheckEnd"), 20), String.Join(",", s.Host.Events))
 			Assert.Equal(New String() {"SET_CONNECTION_TYPE", "SET_CONNECTION_TYPE", "GET_REV", "cpInProgress"}, s.Host.Events.GetRange(0, 4).ToArray())
-			' The version reply (3.2.5, 16 info bytes from 16) is in the PIF and its file.
+			' The version reply (3.2.5, 16 info bytes from 16) is in the PIF and its file, each byte
+			' as at least two digits.
+			Assert.Equal("03", s.SavedParam(0, 0, 2))
+			Assert.Equal("02", s.SavedParam(0, 0, 3))
 			Assert.Equal("0005", s.SavedParam(0, 0, 4))
-			Assert.Equal("016017018019", s.SavedParam(0, 0, 6))
+			Assert.Equal("16171819", s.SavedParam(0, 0, 6))
 			Assert.True(s.PanelSaw("Change Panel Date"))
 
 			s.OnShown(Of frmDisconnect)(Sub(f) f.cmdOK.PerformClick())

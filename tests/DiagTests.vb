@@ -76,7 +76,7 @@ Public Class DiagTests
 				Assert.Equal(GetMultiString(380), f.vsWireless.TextMatrix(2, 1))
 				Assert.Equal(GetMultiString(379), f.vsWireless.TextMatrix(3, 1))
 			End Sub)
-			Assert.Equal("016017018019", s.SavedParam(0, 0, 6))
+			Assert.Equal("16171819", s.SavedParam(0, 0, 6))
 		End Using
 	End Sub
 
@@ -110,14 +110,18 @@ Public Class DiagTests
 
 	''' <summary>
 	''' The Points tab shows eight points a page: &lt;&lt; from the first page wraps to the last (25 to
-	''' 32, disabled on the stand-in), &gt;&gt; from the last wraps to the first, and Goto point 12
-	''' shows the page of 9 to 16.
+	''' 32, disabled on the stand-in), &gt;&gt; from the last wraps to the first, and Goto with "2",
+	''' "x", "0" typed (the x refused) shows the page of point 20, 17 to 24.
 	''' </summary>
 	<Fact>
 	Public Sub ThePointPagesWrapAroundAndGotoFindsThePage()
 		Using s As New Session(Nothing)
 			s.OnShown(Of frmGotoPoint)(Sub(d)
-				d.txtValue.Text = "12"
+				' Each key reaches the box as a typed character does.
+				Dim wndProc As Reflection.MethodInfo = GetType(TextBox).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+				For Each c As Char In "2x0"
+					wndProc.Invoke(d.txtValue, New Object() {Message.Create(d.txtValue.Handle, &H102, New IntPtr(AscW(c)), IntPtr.Zero)})
+				Next
 				d.cmdOK.PerformClick()
 			End Sub)
 			RunDiag(s, Sub(f)
@@ -138,8 +142,8 @@ Public Class DiagTests
 				Assert.Equal(GetMultiString(380), f.vsPointsStat.TextMatrix(5, 3))
 
 				f.cmdGotoIndex.PerformClick()
-				Assert.True(Session.Until(Function() f.vsPointsStat.TextMatrix(1, 8) = "Point 16", 10))
-				Assert.Equal("9", f.vsPointsStat.TextMatrix(0, 1))
+				Assert.True(Session.Until(Function() f.vsPointsStat.TextMatrix(1, 8) = "Point 24", 10))
+				Assert.Equal("17", f.vsPointsStat.TextMatrix(0, 1))
 			End Sub)
 		End Using
 	End Sub
@@ -147,10 +151,16 @@ Public Class DiagTests
 	''' <summary>
 	''' Yes in frmYesNoStates on the Reset Sensors row becomes that row's cell: value 1, shown
 	''' "Yes" in bold red as a pending change, Send Changes shown and the continuous refresh off.
+	''' The Armed State row's dialog, cancelled, is headed with the row's name (text 1844).
 	''' </summary>
 	<Fact>
 	Public Sub ADialogChoiceBecomesThePendingCell()
 		Using s As New Session(Nothing)
+			Dim heading As String = Nothing
+			s.OnShown(Of frmArmedStates)(Sub(d)
+				heading = d.Text
+				d.cmdCancel.PerformClick()
+			End Sub)
 			s.OnShown(Of frmYesNoStates)(Sub(d)
 				d.optStates(1).Checked = True
 				d.cmdOk.PerformClick()
@@ -158,6 +168,8 @@ Public Class DiagTests
 			RunDiag(s, Sub(f)
 				Assert.True(Session.Until(Function() f.vsAreaStat.TextMatrix(10, 1) <> "", 10))
 				Assert.True(f.chkAutoRefresh.Checked)
+				DoubleClick(f.vsAreaStat, 1, 1)
+				Assert.Equal(ReplaceVariable(GetMultiString(1844), "ITEM_NAME", "Armed State"), heading)
 				DoubleClick(f.vsAreaStat, 11, 1)
 				Dim cell As clsDiagCell = f.DPages.Item("Area").DiagParams.Item("ResetSensors").DiagCells.Item("1")
 				Assert.Equal(1, CInt(cell.Value))
@@ -179,7 +191,8 @@ Public Class DiagTests
 	''' <summary>
 	''' With Communications\InternalDiagsEnable = "Yes" the Internal flags tab reads the 38 flags
 	''' into its two grids and logs the microprocessor id and the internal diagnostics; the third
-	''' flag of the second grid, switched on, is sent as flag 22 and reads back on there alone.
+	''' flag of the second grid, switched on in its dialog (headed "Flag Status", text 1844), is
+	''' sent as flag 22 and reads back on there alone.
 	''' </summary>
 	<Fact>
 	Public Sub AFlagOfTheSecondGridIsSentWithItsOwnNumber()
@@ -189,7 +202,9 @@ Public Class DiagTests
 		key.Close()
 		Try
 			Using s As New Session(Nothing)
+				Dim heading As String = Nothing
 				s.OnShown(Of frmOnOffStates)(Sub(d)
+					heading = d.Text
 					d.optStates(1).Checked = True
 					d.cmdOk.PerformClick()
 				End Sub)
@@ -199,6 +214,7 @@ Public Class DiagTests
 					Assert.True(Session.Until(Function() f.vsFlagstat2.TextMatrix(19, 1) <> "", 10))
 					Assert.Equal(GetMultiString(283), f.vsFlagstat2.TextMatrix(3, 1))
 					DoubleClick(f.vsFlagstat2, 3, 1)
+					Assert.Equal(ReplaceVariable(GetMultiString(1844), "ITEM_NAME", "Flag Status"), heading)
 					f.cmdSendChanges.PerformClick()
 					Assert.True(Session.Until(Function() Count(s, "Set Flag mode") = 1, 10))
 					' Send Changes blanks the sent cell ("---") but leaves the grid as it was; the next read

@@ -69,7 +69,7 @@ Public Class ModemTests
 			Assert.False(s.PanelSaw("Get Challenge"))
 			Assert.Contains("GET_REV", s.Host.Events)
 			Assert.Equal("0005", s.SavedParam(0, 0, 4))
-			Assert.Equal("016017018019", s.SavedParam(0, 0, 6))
+			Assert.Equal("16171819", s.SavedParam(0, 0, 6))
 		End Sub)
 	End Sub
 
