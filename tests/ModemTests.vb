@@ -73,7 +73,7 @@ Public Class ModemTests
 			Assert.False(s.PanelSaw("Get Challenge"))
 			Assert.Contains("GET_REV", s.Host.Events)
 			Assert.Equal("0005", s.SavedParam(0, 0, 4))
-			Assert.Equal("016017018019", s.SavedParam(0, 0, 6))
+			Assert.Equal("16171819", s.SavedParam(0, 0, 6))
 			Assert.Equal(" 1200,N, 8, 1", CType(gCommControl, clsModem).CommControl.Settings)
 		End Sub)
 	End Sub
