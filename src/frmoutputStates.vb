@@ -106,8 +106,6 @@ LocalErrorHandler:
     Private Sub VBLM_SetProperties()
         ' A caption whose string lookup fails keeps its designer text.
         On Error Resume Next
-        Me.Text = GetMultiString(541)		'Out&put States
-
         Frame1.Text = GetMultiString(542)		'OUTPUT STATES
 
         optStates(1).Text = GetMultiString(540)		'&On

@@ -80,13 +80,16 @@ Public Class DiagTests
 	End Sub
 
 	''' <summary>
-	''' Output 3 switched on through frmOutputStates is sent with Send Changes (Set Output); the
-	''' host is told RELAY_SET, and the next read shows the stand-in's output 3 on.
+	''' Output 3 switched on through frmOutputStates (headed with its number, text 1846) is sent
+	''' with Send Changes (Set Output); the host is told RELAY_SET, and the next read shows the
+	''' stand-in's output 3 on.
 	''' </summary>
 	<Fact>
 	Public Sub SendChangesSwitchesTheOutputOnThePanel()
 		Using s As New Session(Nothing)
+			Dim heading As String = Nothing
 			s.OnShown(Of frmOutputStates)(Sub(d)
+				heading = d.Text
 				d.optStates(1).Checked = True
 				d.cmdOk.PerformClick()
 			End Sub)
@@ -95,6 +98,7 @@ Public Class DiagTests
 				Assert.True(Session.Until(Function() f.vsOutputsStat.TextMatrix(8, 2) <> "", 10))
 				Assert.Equal(GetMultiString(392), f.vsOutputsStat.TextMatrix(3, 3))
 				DoubleClick(f.vsOutputsStat, 3, 2)
+				Assert.Equal(ReplaceVariable(GetMultiString(1846), "OUTPUT", "3"), heading)
 				Assert.True(f.cmdSendChanges.Visible)
 				f.cmdSendChanges.PerformClick()
 				Assert.True(Session.Until(Function() s.Host.Events.Contains("RELAY_SET"), 10), String.Join(",", s.Host.Events))
@@ -166,7 +170,8 @@ Public Class DiagTests
 				d.cmdOk.PerformClick()
 			End Sub)
 			RunDiag(s, Sub(f)
-				Assert.True(Session.Until(Function() f.vsAreaStat.TextMatrix(10, 1) <> "", 10))
+				' The open tab is first read by the refresh timer, every 10 s.
+				Assert.True(Session.Until(Function() f.vsAreaStat.TextMatrix(10, 1) <> "", 20))
 				Assert.True(f.chkAutoRefresh.Checked)
 				DoubleClick(f.vsAreaStat, 1, 1)
 				Assert.Equal(ReplaceVariable(GetMultiString(1844), "ITEM_NAME", "Armed State"), heading)
