@@ -264,10 +264,12 @@ Public Class HostPif
 	' A parameter that the file does not hold answers with a new panel's value; an unknown one
 	' leaves Value as it is.
 	Public Function GetParam(ByVal ParamID As Integer, ByVal Index As Integer, ByVal Field As Integer, ByRef Value As Object) As Integer Implements IPifDef.GetParam
-		If mParams.ContainsKey(ParamID & "," & Index & "," & Field) Then
-			Value = mParams(ParamID & "," & Index & "," & Field)
-		ElseIf NewPanelValue(ParamID, Field) IsNot Nothing Then
-			Value = NewPanelValue(ParamID, Field)
+		Dim key As String = ParamID & "," & Index & "," & Field
+		Dim newPanel As Object = NewPanelValue(ParamID, Field)
+		If mParams.ContainsKey(key) Then
+			Value = mParams(key)
+		ElseIf newPanel IsNot Nothing Then
+			Value = newPanel
 		End If
 		Return 0
 	End Function
