@@ -19,7 +19,18 @@ Public Class DiagTests
 		Next
 		s.Connect()
 		Assert.True(Session.Until(Function() s.Host.Events.Contains("EventSyncCheckEnd"), 20), String.Join(",", s.Host.Events))
-		s.OnShown(Of frmDiag)(Sub(f)
+		Dim run As Action(Of frmDiag) = Nothing
+		run = Sub(f)
+			' Run inside the plug-in's send (it pumps messages before it sends), the work would hold
+			' that send until it ends: it starts a moment later instead.
+			If New Diagnostics.StackTrace().ToString().Contains("_IControlType_SendData") Then
+				Dim later As New Timer With {.Interval = 100, .Enabled = True}
+				AddHandler later.Tick, Sub()
+					later.Dispose()
+					run(f)
+				End Sub
+				Exit Sub
+			End If
 			Try
 				work(f)
 			Catch ex As Exception
@@ -32,7 +43,8 @@ Public Class DiagTests
 				f.Enabled = True
 				f.Close()
 			End If
-		End Sub)
+		End Sub
+		s.OnShown(run)
 		Assert.Equal(0, s.Comm.DiagStartup())
 		If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
 		Assert.Contains("edcFormClose", s.Host.Events)
@@ -170,8 +182,7 @@ Public Class DiagTests
 				d.cmdOk.PerformClick()
 			End Sub)
 			RunDiag(s, Sub(f)
-				' The open tab is first read by the refresh timer, every 10 s.
-				Assert.True(Session.Until(Function() f.vsAreaStat.TextMatrix(10, 1) <> "", 20))
+				Assert.True(Session.Until(Function() f.vsAreaStat.TextMatrix(10, 1) <> "", 10))
 				Assert.True(f.chkAutoRefresh.Checked)
 				DoubleClick(f.vsAreaStat, 1, 1)
 				Assert.Equal(ReplaceVariable(GetMultiString(1844), "ITEM_NAME", "Armed State"), heading)
