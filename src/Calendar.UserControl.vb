@@ -28,7 +28,7 @@ Imports Microsoft.VisualBasic.Compatibility
 	Private m_dteStartDate As Date
 	' Days of the week
 	Private m_rgstDays(7) As String
-	Private m_iDayOld As Integer
+	Private m_iDayOld As Integer = -1
 	' Date display is serialized
 	Dim m_fLockDisplay As Boolean
 #End Region
@@ -188,7 +188,7 @@ Imports Microsoft.VisualBasic.Compatibility
 	Private Sub lblDay_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles _lblDay_42.Click, _lblDay_41.Click, _lblDay_40.Click, _lblDay_39.Click, _lblDay_38.Click, _lblDay_37.Click, _lblDay_36.Click, _lblDay_35.Click, _lblDay_34.Click, _lblDay_33.Click, _lblDay_32.Click, _lblDay_31.Click, _lblDay_30.Click, _lblDay_29.Click, _lblDay_28.Click, _lblDay_27.Click, _lblDay_26.Click, _lblDay_25.Click, _lblDay_24.Click, _lblDay_23.Click, _lblDay_22.Click, _lblDay_21.Click, _lblDay_20.Click, _lblDay_19.Click, _lblDay_18.Click, _lblDay_17.Click, _lblDay_16.Click, _lblDay_15.Click, _lblDay_14.Click, _lblDay_13.Click, _lblDay_12.Click, _lblDay_11.Click, _lblDay_10.Click, _lblDay_9.Click, _lblDay_8.Click, _lblDay_7.Click, _lblDay_6.Click, _lblDay_5.Click, _lblDay_4.Click, _lblDay_3.Click, _lblDay_2.Click, _lblDay_1.Click
 		' The position in lblDay, so it is 0..41 for a day cell.
 		Dim index As Short = lblDay.IndexOf(CType(eventSender, System.Windows.Forms.Control))
-		If (m_iDayOld <> Nothing) Then
+		If (m_iDayOld >= 0) Then
 			'unhook old day entry
 			lblDay(m_iDayOld).BackColor = System.Drawing.SystemColors.Control
 		End If
@@ -559,7 +559,7 @@ Imports Microsoft.VisualBasic.Compatibility
 	End Sub
 	
 	Private Sub SetMonthAndYear()
-		tbMonth.Text = VB6.Format(Value, "mmmm")
+		tbMonth.Text = VB6.Format(DateSerial(Year_Renamed, Month_Renamed, 1), "mmmm")
 		' Set month and year
 		tbYear.Text = CStr(Year_Renamed)
 	End Sub
