@@ -422,27 +422,27 @@ Public Class Calendar
         ' which becomes column 7.
         iDayStart = CShort(iDayStart - FirstDayOfWeekOffset)
 
-        If iDayStart = 0 Then
-            iDayStart = 7
+        If iDayStart <= 0 Then
+            iDayStart = CShort(iDayStart + 7)
         End If
 
         FixDaysInMonth(iDayStart)
 
-        If FirstDayOfWeekOffset = 1 And iDayStart = 7 Then
+        If iDayStart > FirstDayOfCalendarMonth - FirstDayOfWeekOffset Then
             iReplaceValue = 7
         Else
             iReplaceValue = 0
         End If
 
         ' The index is the zero-based cell of the selected day: (day + first weekday − 2) −
-        ' offset, plus 7 when a Sunday-started month is shown Monday-first. Example: Monday-first,
+        ' offset, plus 7 when the start column wrapped round the week. Example: Monday-first,
         ' month starting Wednesday (Weekday 4), day 10 gives 10 + 4 − 2 − 1 = 11, row 2 column 5.
         ' Without the extra 7, day 1 of a Sunday-started month would give index −1.
         lblDay_Click(lblDay.Item(CShort(Day_Renamed + FirstDayOfCalendarMonth) - 2 - FirstDayOfWeekOffset + iReplaceValue), New System.EventArgs())
     End Sub
 
     Private Sub SetMonthAndYear()
-        tbMonth.Text = VB6.Format(Value, "mmmm")
+        tbMonth.Text = VB6.Format(DateSerial(CInt(Year_Renamed), CInt(Month_Renamed), 1), "mmmm")
         tbYear.Text = CStr(Year_Renamed)
     End Sub
 
