@@ -298,6 +298,11 @@ ProcExit:
         On Error Resume Next
 
         FComm = Nothing
+
+        If CommStartup <> 0 And Not FQueue Is Nothing Then
+            FQueue.Close()
+            FQueue = Nothing
+        End If
 		
 		Finalize()
 
