@@ -40,7 +40,7 @@ Friend Class clsMessages
 			nNoError = Err.LastDllError
 		Else
 			'*** SUCCESS
-			nNoError = 0
+			If Err.LastDllError = 183 Then nNoError = 183 Else nNoError = 0
 		End If
 		
 		If m_lFileHandle.Equals(System.IntPtr.Zero) Then Err.Raise(nNoError)
