@@ -41,6 +41,7 @@ Friend Class clsModem
 		
 		m_bConnected = False
 		
+		_IControlType_ControlDisconnect = 0
 		If CommControl.PortOpen = True Then
 			If m_bRemote Then
                 ' The escape needs about a second of line silence before and after "+++". That is
@@ -62,7 +63,6 @@ Friend Class clsModem
 		Else
 			DebugPrint("Port is closed...")
 		End If
-		_IControlType_ControlDisconnect = 0
 		On Error Resume Next
 		Exit Function
 		
@@ -421,7 +421,7 @@ ProcError:
     ''' 0 without sending anything.
     ''' </summary>
     Private Function ModemTextCmd(ByRef szATCmd As String, ByRef szSuccessResponse As String, ByRef szFailResponse As String, ByRef lTimeOut As Integer) As Integer
-        Dim lEndTime As Integer
+        Dim lEndTime As Date
         Dim CmdAddrs, NumCmds As Object
         Dim szResponse As String
         Dim arg As Byte()
@@ -466,13 +466,13 @@ ProcError:
         ' Stays at 2 (timeout) unless the loop finds a match.
         ModemTextCmd = 2
         'TIMEOUT
-        lEndTime = Date.Now.TimeOfDay.TotalSeconds + lTimeOut
+        lEndTime = Date.Now.AddSeconds(lTimeOut)
         
         ' This pause counts against the deadline. With a timeout of 1 the deadline has already
         ' passed here, so the loop never runs and the call returns 2. Those callers get only the
         ' send and the pause.
         Thread.Sleep(2100)
-        Do Until Date.Now.TimeOfDay.TotalSeconds > lEndTime Or m_bAbortPending
+        Do Until Date.Now > lEndTime Or m_bAbortPending
             
             System.Windows.Forms.Application.DoEvents()
 
@@ -637,10 +637,10 @@ ProcError:
     Public Function GetCharacter(ByRef cNewChar As Byte, ByVal lTimeoutSeconds As Integer) As Integer
         Dim value As Object
         Dim bGrabbed As Boolean
-        Dim lEndTime As Single
+        Dim lEndTime As Date
         On Error GoTo ProcError
 
-        lEndTime = (Date.Now.TimeOfDay.TotalSeconds() + lTimeoutSeconds)
+        lEndTime = Date.Now.AddSeconds(lTimeoutSeconds)
         CommControl.InputLen = 1
         ' Leaves the port in binary mode with InputLen 1. ModemTextCmd sets text mode and InputLen
         ' 0 again on each call.
@@ -653,7 +653,7 @@ ProcError:
                 bGrabbed = True
             End If
 
-        Loop Until ((Date.Now.TimeOfDay.TotalSeconds() > lEndTime) Or bGrabbed)
+        Loop Until ((Date.Now > lEndTime) Or bGrabbed)
 
         If bGrabbed Then
             cNewChar = value(0)
@@ -819,20 +819,20 @@ ProcError:
     
 	Public Function SetCharacter(ByVal lTimeoutSeconds As Integer) As Integer
 		Dim bSent As Boolean
-		Dim lEndTime As Single
+		Dim lEndTime As Date
 		On Error GoTo ProcError
 
-		lEndTime = (Date.Now.TimeOfDay.TotalSeconds() + lTimeoutSeconds)
+		lEndTime = Date.Now.AddSeconds(lTimeoutSeconds)
 		Dim value1 As Object = "#*#*#*"
 
 		bSent = False
 		Do
-			If CommControl.OutBufferCount > 0 Then
+			If CommControl.OutBufferCount = 0 Then
 				CommControl.Output = value1
 				bSent = True
 			End If
 
-		Loop Until ((Date.Now.TimeOfDay.TotalSeconds() > lEndTime) Or bSent)
+		Loop Until ((Date.Now > lEndTime) Or bSent)
 
 	ProcExit:
 		On Error Resume Next
