@@ -59,6 +59,10 @@ Friend Class clsPanelMsg
 		End If
 		
 		OutputData = OutputBuffer
+		' A failed build returns Nothing, so report an error instead of queueing it.
+		If OutputData Is Nothing Then
+			Err.Raise(5)
+		End If
 		
 		' add the message to the outgoing queue
 		If Not FQueue Is Nothing Then
