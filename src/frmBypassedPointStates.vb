@@ -6,6 +6,7 @@ Partial Friend Class frmBypassedPointStates
     Private Shared m_vb6FormDefInstance As frmBypassedPointStates
     Private Shared m_InitializingDefInstance As Boolean
 	Private m_iStatus As Short
+	Private m_sTitle As String
 	Private Enum eStatus
 		OK = 1
 		CancelData = 2
@@ -66,6 +67,7 @@ Partial Friend Class frmBypassedPointStates
         optStates(0).Checked = Val(Value) = 1
         optStates(1).Checked = Val(Value) = 0
 
+        m_sTitle = sTitle
         Me.Text = sTitle
 
         Me.ShowDialog()
@@ -129,6 +131,7 @@ ErrorHandler:
 
         oLocalFont.SetFont(Me.Controls)
         Call VBLM_SetProperties()
+        If Len(m_sTitle) > 0 Then Me.Text = m_sTitle
 
         Call Me.SetBounds(CInt(VB6.TwipsToPixelsX((VB6.PixelsToTwipsX(Screen.PrimaryScreen.Bounds.Width) - VB6.PixelsToTwipsX(Me.Width)) / 2)), CInt(VB6.TwipsToPixelsY((VB6.PixelsToTwipsY(Screen.PrimaryScreen.Bounds.Height) - VB6.PixelsToTwipsY(Me.Height)) / 2)), 0, 0, Windows.Forms.BoundsSpecified.Location)
 
