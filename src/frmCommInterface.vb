@@ -628,6 +628,7 @@ L1:
 
         Dim szTemp As String, iReturn As Integer
         Dim iStatus As Short, idcerr As Short
+        On Error GoTo L1
 
         If Not gCommControl.AbortPending Then
             cmdModemdial.Enabled = False
@@ -666,6 +667,15 @@ L0:
             cmbConnect_SelectedIndexChanged(cmbConnect, New System.EventArgs())
         End If
         Exit Sub
+L1:
+        iReturn = Err.Number
+        With gErrObj
+            .Add(Err.Number.ToString, "", "", 0, Today, TimeOfDay, -1, mcMODULE_NAME, "cmdModemdial_Click", "", 0, "", "", gWarningLevel, "")
+            .AddlText = ""
+            .LogError()
+            .Clear()
+        End With
+        Resume L0
     End Sub
 
     ''' <summary>
@@ -1608,8 +1618,8 @@ L1:
                 Dim iFirst As Short = -1, iLast As Short = -1
                 Dim szString1 As String = ToString_Renamed(Data, iFirst, iLast)
                 ' InStr = 1 means the reply starts with m_sPingResponse, which cmdTestPanel_Click
-                ' sets. Any other text is checked as an echo payload.
-                If InStr(szString1, m_sPingResponse) = 1 Then
+                ' sets. Any other text, except the timeout marker, is checked as an echo payload.
+                If InStr(szString1, m_sPingResponse) = 1 Or szString1 = "TIMEOUT" Then
                     If gCommControl.AbortPending Then Exit Sub
                     If szString1 = "TIMEOUT" Then
                         ' For an unencrypted network link with no good reply yet, each timeout
@@ -1764,6 +1774,7 @@ L1:
                     szTemp = GetMultiString(1976)
                     AddStatus(szTemp)
                     Err.Raise(-2147196451)
+                Else : Err.Raise(-2147216503)
                 End If
             Case "Get Version Information"
                 Dim iBytes As Integer
