@@ -181,8 +181,6 @@ ErrorHandler:
         Call WritePanelDate(Me, False)
 
         ' Enable Read/Write Once Response Has Been Received
-        cmdOK.Enabled = True
-        cmdGetCurrentDateTimeFromPanel.Enabled = True
 
 
 ExitOK_Click:
@@ -286,6 +284,7 @@ ErrorHandler:
 		Call gErrObj.Add(CStr(Err.Number), "", "", 0, Today, TimeOfDay, -1, mcMODULE_NAME, "ReadPanelDateTime()", "", 0, "", "", gWarningLevel, "")
 		gErrObj.AddlText = ""
 		Call gErrObj.LogError()
+		gErrObj.Clear()
 		
 		Resume ExitReadPanelDateTime
 	End Sub
