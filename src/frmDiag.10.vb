@@ -110,12 +110,12 @@ Partial Friend Class frmDiag
 				End If
 				
 GotDirty: 
+				' Auto refresh is turned off while edits are pending. Its prior state is kept here
+				' so the clean branch above can restore it.
+				If Not Me.cmdSendChanges.Visible Then m_iCheck = Me.chkAutoRefresh.CheckState
 				DP.Dirty = True
 				DParam.Dirty = True
 				Me.cmdSendChanges.Visible = True
-				' Auto refresh is turned off while edits are pending. Its prior state is kept here
-				' so the clean branch above can restore it.
-				m_iCheck = Me.chkAutoRefresh.CheckState
 				Me.chkAutoRefresh.CheckState = System.Windows.Forms.CheckState.Unchecked
 DirtyDone: 
 			End If
@@ -158,7 +158,9 @@ bailTheSub:
 	
 	Private Sub vsPanelStat_MouseMoveEvent(ByVal sender As Object, ByVal e As AxVSFlex8U._IVSFlexGridEvents_MouseMoveEvent) Handles vsPanelStat.MouseMoveEvent
 		
-		ToolTip1.SetToolTip(vsPanelStat, vsPanelStat.TextMatrix(vsPanelStat.MouseRow, vsPanelStat.MouseCol))
+		If vsPanelStat.MouseRow >= 0 And vsPanelStat.MouseCol >= 0 Then
+			ToolTip1.SetToolTip(vsPanelStat, vsPanelStat.TextMatrix(vsPanelStat.MouseRow, vsPanelStat.MouseCol))
+		End If
 		
 	End Sub
 	
