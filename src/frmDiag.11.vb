@@ -228,11 +228,11 @@ Partial Friend Class frmDiag
 ' still pending.
 VBPref_iRecordNum_Renamed_Dirty: 
 					' Auto-refresh is switched off while changes are pending, and its prior state
-					' goes to m_iCheck.
+					' goes to m_iCheck when the first change becomes pending.
 					oPage.Dirty = True
 					oParam.Dirty = True
+					If Not cmdSendChanges.Visible Then m_iCheck = chkAutoRefresh.CheckState
 					cmdSendChanges.Visible = True
-					m_iCheck = chkAutoRefresh.CheckState
 					chkAutoRefresh.CheckState = 0
 				End If
 			End If
@@ -332,8 +332,8 @@ PROC_ERR:
 VBPref_iRecordNum_Renamed_Dirty: 
 					oPage.Dirty = True
 					oParam.Dirty = True
+					If Not cmdSendChanges.Visible Then m_iCheck = chkAutoRefresh.CheckState
 					cmdSendChanges.Visible = True
-					m_iCheck = chkAutoRefresh.CheckState
 					chkAutoRefresh.CheckState = 0
 				End If
 			End If
