@@ -22,9 +22,11 @@ Partial Friend Class frmDiag
         Dim iRetCode As Integer
         Dim oPage As clsDiagPage
         Dim iOffset As Short
+        Dim iFirstPt As Short
 
 
         iOffset = 0
+        iFirstPt = StartPt
 
         On Error GoTo PROC_ERR
 
@@ -171,6 +173,7 @@ Partial Friend Class frmDiag
         End If
 
         ' distribute
+        StartPt = iFirstPt
         For PointsLoop = 1 To oPage.NofCells
             Call gPIF.GetParam(40, StartPt - 1, 1, sPtText)
 
