@@ -129,18 +129,31 @@ ErrHandler:
         Dim i As Short
         Dim lValue As Integer
 
+        On Error GoTo ErrHandler
         response = MsgBox(GetMultiString(1840), MsgBoxStyle.YesNo, GetMultiString(1834))
         If response = vbYes Then    ' User chose Yes.
             pMe = Me
             i = 5
             lValue = modExecFunctions.SMFactorydefault(pMe, i, False)
-            ' This routine has no error handler, so the raised error leaves the Click event to
-            ' whatever called it.
+            ' The raised error is logged by the error handler below.
             If lValue Then
                 Err.Raise(vbObjectError + 25016, , , , )
             End If
         Else    ' User chose No.
         End If
+
+ExitRoutine:
+        Exit Sub
+
+ErrHandler:
+        With gErrObj
+            .Add(Err.Number.ToString, "", "", , , , , mcMODULE_NAME, "cmdFactorydefault_Click()")
+            .AddlText = ""
+            .LogError()
+            .Clear()
+        End With
+
+        Resume ExitRoutine
 
     End Sub
 	
