@@ -337,7 +337,7 @@ HandleError:
 			Case 2
 				' Integer division: 32 \ 8 = 4 pages of points, so the index buttons are shown
 				' only when the points fill more than one page.
-				SetIndexButtons(m_iNofPoints \ m_iPointsPerPage > 1)
+				SetIndexButtons(m_iPointsPerPage > 0 AndAlso m_iNofPoints \ m_iPointsPerPage > 1)
 			Case 3
                 SetIndexButtons(False)
 			Case 1
