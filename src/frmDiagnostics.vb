@@ -230,8 +230,9 @@ Partial Friend Class frmDiag
             Case 3 ' outputs status
                 Select Case msg.Name
                     Case "Get Output Battery State"
-                        ' A "Get Output Battery State" reply restarts the output cycle. The count
-                        ' is compared with 4, although five output replies add to it.
+                        ' A "Get Output Battery State" reply restarts the output cycle. Five
+                        ' output replies complete it, or four when the panel's revision gets no
+                        ' low signal request.
                         outputcount = 0
                         ReDim baOutputsBstate(UBound(i))
                         For z = 0 To UBound(i)
@@ -273,7 +274,7 @@ Partial Friend Class frmDiag
                     chkAutoRefresh.Enabled = True
                     chkAutoRefresh.CheckState = System.Windows.Forms.CheckState.Checked
                 End If
-                If outputcount = 4 Then
+                If outputcount = 5 OrElse (outputcount = 4 AndAlso CheckRevisionSupports(gPnlRevision) <> 0) Then
                     GoTo CheckAdditionalMsg
                 End If
             Case 1 ' SDI status
