@@ -26,6 +26,7 @@ Friend Class frmGotoIndex
 	Private m_iNofIndexesShowed As Short
 	
 	Private m_iStartIndex As Short
+	Private m_bCaptionsSet As Boolean
 	Const mcMODULE_NAME As String = "frmGotoIndex"
 	
 	Public Function Display(ByRef vsGrid As AxVSFlex8U.AxVSFlexGrid, ByVal iNofIndexesTotal As Short, ByVal iNofIndexesShowed As Short, ByVal bPivot As Boolean, ByVal sParamName As String) As Integer
@@ -38,6 +39,7 @@ Friend Class frmGotoIndex
         lblParamName.Text = modGlobals.ReplaceVariable(sCaption, "ITEM_NAME", LCase(sParamName))
         sCaption = GetMultiString(525)
         Me.Text = modGlobals.ReplaceVariable(sCaption, "ITEM_NAME", sParamName)
+        m_bCaptionsSet = True
         Me.ShowDialog()
         If m_iStatus = 1 Then
             ' A pivoted grid shows items as rows, otherwise as columns.
@@ -164,10 +166,10 @@ L1:
 	Private Sub VBLM_SetProperties()
 		On Error Resume Next
 		
-		Me.Text = GetMultiString(525)
+		If Not m_bCaptionsSet Then Me.Text = GetMultiString(525)
 		cmdCancel.Text = GetMultiString(125)
 		cmdOk.Text = GetMultiString(124)
-		lblParamName.Text = GetMultiString(526)
+		If Not m_bCaptionsSet Then lblParamName.Text = GetMultiString(526)
 		On Error GoTo 0
 	End Sub
 End Class
