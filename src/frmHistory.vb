@@ -329,8 +329,11 @@ cmdOK_Click_Error:
                     System.Windows.Forms.Application.DoEvents()
                     System.Threading.Thread.Sleep(2000)
                     Me.Hide()
-                ElseIf Status >= 16 And m_HistoryEventCount <= 32 Then
+                ElseIf Status >= 16 And m_HistoryEventCount <= 32 And m_iStatus <> 2 Then
                     ret = SMGetEventlog(m_PrevTimestamp, Me, 5, False)
+                    If ret <> 0 Then
+                        Err.Raise(-2147216503)
+                    End If
                 End If
 
         End Select
