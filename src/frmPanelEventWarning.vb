@@ -90,8 +90,8 @@ Friend Class frmPanelEventWarning
         ' The bar starts full at MAXTIME and drains toward zero as the deadline nears.
         pbCountDown.Max = MAXTIME
         pbCountDown.Value = MAXTIME
-        ' The deadline is in seconds since midnight. For example, 36000.0 plus 30 gives 36030.0.
-        mTimeOut = System.DateTime.Now.TimeOfDay.TotalSeconds + MAXTIME
+        ' The deadline is in seconds on the system clock. For example, the current seconds plus 30.
+        mTimeOut = System.DateTime.Now.Ticks / System.TimeSpan.TicksPerSecond + MAXTIME
 
 
         s = GetMultiString(278)
@@ -238,9 +238,9 @@ HandleErr:
     Private Sub frmPanelEventWarning_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Closed
         gPanelEventFormOpen = False
         ' Closing without a choice, such as with the close box, also counts as hang up.
+        Me.tmrCountDown.Enabled = False
         If Not (mStatus = 1) Then
             gUsersChoiceRet = 1
-            Me.tmrCountDown.Enabled = False
         End If
 
     End Sub
@@ -300,7 +300,7 @@ HandleErr:
         Static rcount As Short
         On Error GoTo HandleError
 
-        dbCurTime = System.DateTime.Now.TimeOfDay.TotalSeconds
+        dbCurTime = System.DateTime.Now.Ticks / System.TimeSpan.TicksPerSecond
         rcount = rcount + 1
         ' Pulls the dialog to the foreground on every tick, so other windows cannot stay above it
         ' while the countdown runs.
