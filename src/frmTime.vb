@@ -100,6 +100,7 @@ Friend Class frmTime
 
 
 		txtHour.Text = VB6.Format(IM, "00")
+		If itime < 0 And IM = 0 Then txtHour.Text = "-00"
 		txtMinute.Text = VB6.Format(Math.Abs(itime) Mod 60, "00")
 
 		Me.ShowDialog()
@@ -144,7 +145,7 @@ PROC_ERR:
 	Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
 		On Error GoTo PROC_ERR
 
-		If CShort(txtHour.Text) >= 0 Then
+		If CShort(txtHour.Text) >= 0 And Not txtHour.Text.Trim.StartsWith("-") Then
 			TimeInMinutes = (CDbl(60) * Val(txtHour.Text)) + Val(txtMinute.Text)
 		Else
 			' The sign comes from the hour field only: negative hours subtract the minutes, so
@@ -325,7 +326,11 @@ PROC_ERR:
 
 		' An empty hour becomes 0 and is shown as "00".
 		If txtHour.Text = "" Then txtHour.Text = 0
-		txtHour.Text = VB6.Format(txtHour.Text, "00")
+		If txtHour.Text.StartsWith("-") And Val(txtHour.Text) = 0 Then
+			txtHour.Text = "-00"
+		Else
+			txtHour.Text = VB6.Format(txtHour.Text, "00")
+		End If
 
 		Dim escape As Short
 		escape = (CDbl(60) * Val(txtHour.Text)) + Val(txtMinute.Text)
@@ -420,6 +425,10 @@ PROC_ERR:
 		Else
 			If txtHour.Text = -12 Or txtHour.Text = 13 Then
 				txtMinute.Text = "00"
+				If Chr(KeyAscii) <> vbBack Then
+					Beep()
+					KeyAscii = 0
+				End If
 			End If
 		End If
 
