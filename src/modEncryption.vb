@@ -19,7 +19,7 @@ Public Function EncryptData(ByVal OutData As Object, ByVal Key As String) As Obj
     Dim Ivector(15) As Byte ' initial vector (unique vector to ensure unique encryption)
     Dim TempData(MAX_DATA_SIZE - 1) As Byte
     Dim LengthOfBytesToEncrypt As Integer ' for byte addition for length not divisable by 16
-    Dim LoopPtr As Short
+    Dim LoopPtr As Integer
     Dim TotalBytes As Short
     Dim FinalBuff() As Byte
     Dim NextDataToSend As Short
@@ -116,7 +116,7 @@ Public Function DecryptData(ByVal InData As Object, ByVal Key As String) As Obje
     Dim NumBytesRead As Short
     Dim TotalBytesToDecrypt As Short
     Dim LengthOfBytesToDecrypt As Integer ' for byte addition for length not divisable by 16
-    Dim LoopPtr As Short
+    Dim LoopPtr As Integer
     Dim BytesThisPass As Short
     Dim NextDataToDecrypt As Short
     Dim OutBuffPtr As Short
@@ -143,6 +143,9 @@ Public Function DecryptData(ByVal InData As Object, ByVal Key As String) As Obje
     
     ' next two bytes is the actual size
     TotalBytesToDecrypt = (InData(16) * 256) + InData(17)
+    If TotalBytesToDecrypt > (NumBytesRead - 18) Then
+     Exit Function
+    End If
     
     ' Get encrypted bytes
     For LoopPtr = 18 To UBound(InData)
