@@ -227,7 +227,7 @@ Module modErrorList
     Public Const ERR_READEXPANDEDPOINTSSTATUS As Integer = vbObjectError + 5615
     Public Const ERR_READAREAOPTIONSSTATUS As Integer = vbObjectError + 5616
     Public Const ERR_READKEYPADOPTIONSSTATUS As Integer = vbObjectError + 5617
-    Public Const ERR_READFLAGSTATUS As Integer = vbObjectError + 5600
+    Public Const ERR_READFLAGSTATUS As Integer = vbObjectError + 5618
 
 	'----------------------------------------- Send Status Request Errors-----------------------------------
     Public Const ERR_SENDREQPANELSTATUS As Integer = vbObjectError + 5700
