@@ -207,7 +207,7 @@ Module modErrorList
 	Public Const ERR_READEXPANDEDPOINTSSTATUS As Integer = -2147215889
 	Public Const ERR_READAREAOPTIONSSTATUS As Integer = -2147215888
 	Public Const ERR_READKEYPADOPTIONSSTATUS As Integer = -2147215887
-	Public Const ERR_READFLAGSTATUS As Integer = -2147215904
+	Public Const ERR_READFLAGSTATUS As Integer = -2147215886
 	''' <summary>
 	''' The status-request block runs from 5700 to 5720. Flags take index 18 (5718), and
 	''' ERR_SENDREQMICPSTATUS and ERR_SENDREQINTDIAGSTATUS follow at 5719 and 5720.
