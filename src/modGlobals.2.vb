@@ -16,10 +16,10 @@ Friend Module modGlobals
       If State = -1 Then
          ' -1 is HWND_TOPMOST. State is compared with -1, the value of VB True as a Short, so
          ' passing BTRUE (1) takes the Else branch.
-         SetWindowPos((frm.Handle.ToInt32), -1, 0, 0, 0, 0, -1)
+         SetWindowPos((frm.Handle.ToInt32), -1, 0, 0, 0, 0, &H1 Or &H2)
       Else
          ' -2 is HWND_NOTOPMOST. Any State other than -1 clears topmost.
-         SetWindowPos((frm.Handle.ToInt32), -2, 0, 0, 0, 0, -1)
+         SetWindowPos((frm.Handle.ToInt32), -2, 0, 0, 0, 0, &H1 Or &H2)
       End If
    End Sub
    ''' <summary>
@@ -326,10 +326,10 @@ Friend Module modGlobals
    ''' </summary>
    Public Declare Function CloseHandle% Lib "kernel32" (ByVal hObject As Integer)
    Public Declare Function MapViewOfFile Lib "kernel32" (ByVal hFileMappingObject As Integer, ByVal dwDesiredAccess As Integer, ByVal dwFileOffsetHigh As Integer, ByVal dwFileOffsetLow As Integer, ByVal dwNumberOfBytesToMap As Integer) As Integer
-   Public Declare Function UnmapViewOfFile Lib "kernel32" (ByVal lpBaseAddress As Object) As Integer
+   Public Declare Function UnmapViewOfFile Lib "kernel32" (ByVal lpBaseAddress As Integer) As Integer
    Public Declare Sub CopyMemory Lib "kernel32" Alias "RtlMoveMemory" (ByRef dest As Object, ByRef Source As Object, ByVal NumBytes As Integer)
    Declare Function HTMLHelp Lib "hhctrl.ocx" Alias "HtmlHelpA" (ByVal hWnd As Integer, ByVal lpHelpFile As String, ByVal wCommand As Integer, ByVal dwData As Integer) As Integer
-   Public Declare Function CreateFileMapping Lib "kernel32.dll" Alias "CreateFileMappingA" (ByVal hFile As Long, ByRef lpFileMappigAttributes As Long, ByVal flProtect As Long, ByVal dwMaximumSizeHigh As Long, ByVal dwMaximumSizeLow As Long, ByVal lpName As String) As Long
+   Public Declare Function CreateFileMapping Lib "kernel32.dll" Alias "CreateFileMappingA" (ByVal hFile As Integer, ByRef lpFileMappigAttributes As Integer, ByVal flProtect As Integer, ByVal dwMaximumSizeHigh As Integer, ByVal dwMaximumSizeLow As Integer, ByVal lpName As String) As Integer
 
    ' Defining a common memory location to be used by the diag dialog.
    '
