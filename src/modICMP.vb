@@ -119,7 +119,8 @@ Module modICMP
     End Function
 
     ''' <summary>
-    ''' TimeOut is given in seconds and is converted in place, so the caller's variable changes.
+    ''' TimeOut is given in seconds and is converted in place when the milliseconds fit a Short,
+    ''' so the caller's variable changes.
     ''' When a host name is passed, sIpAddr is replaced by the resolved dotted address. Status
     ''' always receives the outcome text.
     ''' </summary>
@@ -143,6 +144,7 @@ Module modICMP
 
         Dim lhSession As Integer
         Dim lDestAddr As Integer
+        Dim lTimeOutMs As Integer
         Dim sDataSend As String
 
         Dim blnOK As Boolean
@@ -163,7 +165,8 @@ Module modICMP
         lReturnCode = 1
 
         'Set timeout
-        TimeOut = TimeOut * 1000
+        lTimeOutMs = CInt(TimeOut) * 1000
+        If lTimeOutMs <= Short.MaxValue Then TimeOut = CShort(lTimeOutMs)
 
         'Get a handle
         lhSession = IcmpCreateFile()
@@ -216,8 +219,8 @@ Module modICMP
                 .Tos = 8
             End With
 
-            ' TimeOut is in milliseconds at this point.
-            blnOK = CBool(IcmpSendEcho(New IntPtr(lhSession), lDestAddr, sDataSend, Len(sDataSend), IpOpt, IpRep, 163, TimeOut))
+            ' lTimeOutMs holds the timeout in milliseconds.
+            blnOK = CBool(IcmpSendEcho(New IntPtr(lhSession), lDestAddr, sDataSend, Len(sDataSend), IpOpt, IpRep, 163, lTimeOutMs))
 
             If blnOK Then
                 ' An IP_STATUS of 0 is a successful reply. The round-trip time replaces the RTT
@@ -232,7 +235,7 @@ Module modICMP
                 End If
             Else
                 Status = GetMultiString(1489)
-                lReturnCode = 0
+                lReturnCode = 1
             End If
         End If
 
@@ -246,7 +249,7 @@ ExitProc:
 
         'Return
 ExitFunc:
-        ' Stays 1 on every path that does not reach a success or send-failure branch.
+        ' Stays 1 on every path that does not reach the success branch.
         SendEcho = lReturnCode
 
     End Function
