@@ -63,6 +63,7 @@ HandleCheckPanelSyncronizationExit:
 		Exit Function
 		
 HandleCheckPanelSyncronizationError:
+		CheckPanelSyncronization = Err.Number
 		gErrObj.Add(CStr(Err.Number), "", "", 0, Today, TimeOfDay, -1, mcMODULE_NAME, "CheckPanelSyncronization()", "", 0, "", "", gWarningLevel, "")
 		gErrObj.AddlText = ""
 		gErrObj.LogError()
@@ -569,6 +570,9 @@ HandlePanelSyncronizationError:
 		On Error GoTo HandleCalcRPSCRCError
 		
 		lErrorNumber = CalCBlockChecksums()
+		If lErrorNumber <> 0 Then
+			Err.Raise(lErrorNumber)
+		End If
 
 		For Q = 0 To 20 'upgraded max UNCHECKED to maximum limit value
 			RPSCBlockData(Q * 2) = LoByte(CInt(gCBlockChk_Rps(Q)))
