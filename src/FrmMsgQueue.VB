@@ -80,7 +80,7 @@ Private WithEvents CQueue As MsgQ.clsMsgQueue
         If Not m_bUnload Then
 
             '-- Is it time to refresh
-            If (gLastDiagUpdate = 0) Or ((Now.TimeOfDay.TotalSeconds - gLastDiagUpdate) > (gDiagRefreshInterval / 1000)) Then
+            If (gLastDiagUpdate = 0) Or ((Now.Ticks / TimeSpan.TicksPerSecond - gLastDiagUpdate) > (gDiagRefreshInterval / 1000)) Then
 
                 '-- Is Diag Form loaded
                 If Not FDiag Is Nothing Then

@@ -404,9 +404,8 @@ Finished:
         Exit Sub
 CheckAdditionalMsg:
         bKeepAlive = True
-        ' TimeOfDay seconds restart near 0 at midnight, so a stored value can be larger than a
-        ' later one.
-        gLastDiagUpdate = DateTime.Now.TimeOfDay.TotalSeconds
+        ' Seconds on the system clock, which go on past midnight.
+        gLastDiagUpdate = DateTime.Now.Ticks / TimeSpan.TicksPerSecond
         GoTo Finished
 Errorhandler:
         ' Only the five status-reading errors lead to a fresh status request. Every other error
