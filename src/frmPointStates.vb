@@ -140,10 +140,6 @@ DisplayErr:
 		On Error Resume Next
 		
 		
-		' forms (caption)
-		
-		Me.Text = GetMultiString(992)
-		
 		' controls (controls)
 		
 		Frame1.Text = GetMultiString(993)
