@@ -66,6 +66,9 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
 				dt = CDate(Expression)
 			ElseIf IsNumeric(Expression) Then
 				dt = Date.FromOADate(CDbl(Expression))
+			ElseIf Not IsDate(Expression) Then
+				' A text that is neither a number nor a date comes back as it is.
+				Return CStr(Expression)
 			Else
 				dt = CDate(Expression)
 			End If
