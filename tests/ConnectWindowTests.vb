@@ -62,6 +62,22 @@ Public Class ConnectWindowTests
 	End Sub
 
 	<Fact>
+	Public Sub TestPanelOnASilentPanelReportsTheMissingEcho()
+		Dim lines As List(Of String) = Nothing
+		' The panel answers Get Challenge and Establish Connection, then nothing: the echo request times out.
+		Using s As New Session(New Dictionary(Of String, String) From {{"sTimeOut", "2"}}, "--silent-after", "2")
+			s.OnShown(Of frmCommInterface)(Sub(f)
+				lines = StatusLines(f)
+				f.cmdTestPanel.PerformClick()
+				Session.Until(Function() lines.Contains(GetMultiString(1361)), 30)
+				f.Close()
+			End Sub)
+			Assert.Equal(0, s.Comm.CommStartup())
+			Assert.Contains(GetMultiString(1361), lines)
+		End Using
+	End Sub
+
+	<Fact>
 	Public Sub APortOutOfRangeIsRefused()
 		Dim message As String = Nothing, title As String = Nothing
 		Dim stillOpen As Boolean

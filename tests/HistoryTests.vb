@@ -157,7 +157,7 @@ Public Class HistoryTests
 			Assert.Equal(New String() {"DSC_DISPLAY_MODE", "HISTORY_ALL", "DSC_EVENT_RECEIVED", "DSC_EXIT_MODE"},
 				s.Host.Events.GetRange(start, s.Host.Events.Count - start).ToArray())
 			Assert.Equal(16, keeper.Records.Count)
-			' The second request, queued as the first block came in, is dropped.
+			' No second request is sent for the cancelled retrieval.
 			Session.Until(Function() False, 1)
 			SyncLock s.PanelLog
 				Assert.Equal(1, s.PanelLog.FindAll(Function(l) l.StartsWith("-> Get Eventlog")).Count)

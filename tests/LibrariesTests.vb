@@ -33,6 +33,16 @@ Public Class LibrariesTests
 	End Sub
 
 	<Fact>
+	Public Sub DecryptDataRefusesAFrameShorterThanItsLength()
+		Dim Key As String = "00112233445566778899AABBCCDDEEFF"
+		' 40 bytes encrypt to 18 + 48; without the last block the stored length, 40, is more than is left.
+		Dim Truncated As Byte() = CType(modEncryption.EncryptData(New Byte(39) {}, Key), Byte()).Take(18 + 32).ToArray()
+		Dim Decrypt As System.Threading.Tasks.Task(Of Object) = System.Threading.Tasks.Task.Run(Function() modEncryption.DecryptData(Truncated, Key))
+		Assert.True(Decrypt.Wait(5000))
+		Assert.Null(Decrypt.Result)
+	End Sub
+
+	<Fact>
 	Public Sub SendEchoToLoopbackIsAnswered()
 		Dim Address As String = "127.0.0.1"
 		Dim Status As String = ""

@@ -34,12 +34,14 @@ Public Class SyncTests
 		End SyncLock
 	End Function
 
-	''' <summary>First session: Connect, OK on the UTC offset (hour, minute), then the sync dialog's pick.</summary>
+	''' <summary>First session: Connect, OK on the UTC offset (hour, minute; Nothing keeps what the window shows), then the sync dialog's pick.</summary>
 	Private Shared Sub Start(ByVal s As Session, ByVal pick As Func(Of frmPanelSyncro, RadioButton), Optional ByVal hour As String = "00", Optional ByVal minute As String = "00")
 		s.OnShown(Of frmCommInterface)(Sub(f) f.cmdConnect.PerformClick())
 		s.OnShown(Of frmTime)(Sub(f)
-			f.txtHour.Text = hour
-			f.txtMinute.Text = minute
+			If Not hour Is Nothing Then
+				f.txtHour.Text = hour
+				f.txtMinute.Text = minute
+			End If
 			f.cmdOK.PerformClick()
 		End Sub)
 		s.OnShown(Of frmPanelSyncro)(Sub(f)
@@ -97,6 +99,18 @@ Public Class SyncTests
 			Start(s, Function(f) f.optNoUpdate, "03", "45")
 			Assert.True(Session.Until(Function() s.Host.Events.Contains("EventSyncCheckEnd"), 30), String.Join(",", s.Host.Events))
 			Assert.InRange(ClockAhead(s) - 225, -2, 2)
+		End Using
+	End Sub
+
+	<Fact>
+	Public Sub AStoredOffsetUnderAnHourWestOfUtcStaysWest()
+		Using s As New Session(Nothing)
+			' 30 minutes with the negative sign: the window shows -00:30, and OK keeps it.
+			s.Pif.SetParam(57, 0, 1, "30")
+			s.Pif.SetParam(58, 0, 1, 1)
+			Start(s, Function(f) f.optNoUpdate, Nothing)
+			Assert.True(Session.Until(Function() s.Host.Events.Contains("EventSyncCheckEnd"), 30), String.Join(",", s.Host.Events))
+			Assert.InRange(ClockAhead(s) + 30, -2, 2)
 		End Using
 	End Sub
 
