@@ -89,7 +89,7 @@ Friend Class clsModem
 			szMsg = GetMultiString(157)
 			szMsg = ReplaceVariable(szMsg, "APP_NAME", "RPS")
 			MsgBox(GetMultiString(309) & vbCrLf & GetMultiString(310), MsgBoxStyle.OkOnly, szMsg)
-			Err.Raise(-2147216470)
+			Err.Raise(ERR_INCOMINGRINGINGNG)
 		Else
 			If Not frm Is Nothing Then
 				frm.AddStatus(GetMultiString(311))
@@ -225,13 +225,13 @@ Friend Class clsModem
         ' other nonzero status is raised as is.
         If lStatus Then
             If lStatus = 2 Then
-                Err.Raise(-2147216493)
+                Err.Raise(ERR_MODEM_COMMUNICATE)
             ElseIf lStatus = 1 Then
-                Err.Raise(-2147216491)
+                Err.Raise(ERR_NOCARRIER)
             ElseIf lStatus = 3 Then
                 'Busy is a catchable error condition
                 'An error condition (raise an error) may pop a message box that could interfer with modem dialing
-                Err.Raise(-2147216469)
+                Err.Raise(ERR_MODEM_BUSY)
             Else
                 Err.Raise(lStatus)
             End If
@@ -248,14 +248,14 @@ ProcExit:
         ' resets gCurrTime to gDelayTime.
         If m_bAbortPending Then
             m_bConnected = False
-            _IControlType_Connect = -2147216501 'EXIT_CODE_ABORTED
+            _IControlType_Connect = ABORT_CONNECTION 'EXIT_CODE_ABORTED
             frm.tmrDelay.Enabled = False
             frm.lblRetryCount.Text = ""
             gCurrTime = gDelayTime
             frm.lblRetryCount.Visible = False 
             Return _IControlType_Connect
         Else
-            If lStatus <> -2147216501 Then 'EXIT_CODE_ABORTED
+            If lStatus <> ABORT_CONNECTION Then 'EXIT_CODE_ABORTED
                 ' And binds tighter than Or. Status messages are shown for every mode except
                 ' Modal/IP, and for Modal/IP only while bModemdial is still True.
                 If (frm.cmbConnect.Text) <> GetMultiString(1830) Or (frm.cmbConnect.Text) = GetMultiString(1830) And bModemdial Then
@@ -308,7 +308,7 @@ ProcError:
         CommControl.CommPort = CommPort
         
         If CommControl.PortOpen Then
-            Err.Raise(-2147216494)
+            Err.Raise(ERR_PORTPREP)
         End If
         
         '************************************************
@@ -334,7 +334,7 @@ ProcExit:
             If Not frm Is Nothing Then
                 frm.AddStatus(GetMultiString(316))
             End If
-            _IControlType_PortPrep = -2147216494
+            _IControlType_PortPrep = ERR_PORTPREP
         End If
         Exit Function
         
@@ -357,7 +357,7 @@ ProcError:
         ' initialization fails.
         Do
             If m_bAbortPending Then
-                Err.Raise(-2147216501) 'EXIT_CODE_ABORTED
+                Err.Raise(ABORT_CONNECTION) 'EXIT_CODE_ABORTED
             End If
             
             lStatus = ModemTextCmd(ResetCmd, "OK", "ERROR", 100)
@@ -378,12 +378,12 @@ ProcError:
             frm.AddStatus(GetMultiString(317))
         End If
         
-        Err.Raise(-2147216499)
+        Err.Raise(ERR_MODEMRESET)
         
 LExitLoop: 
         
         If m_bAbortPending Then
-            Err.Raise(-2147216501) 'EXIT_CODE_ABORTED
+            Err.Raise(ABORT_CONNECTION) 'EXIT_CODE_ABORTED
         End If
         
         ' PreDialInit runs only after a successful reset. Its failure raises a separate code from
@@ -397,7 +397,7 @@ LExitLoop:
                 frm.AddStatus(GetMultiString(319))
             End If
             'Item# 39 - wrong return code, -2147216500 changed to -2147216490
-            Err.Raise(-2147216490)
+            Err.Raise(ERR_MODEM_INIT)
         End If 
 
         _IControlType_ControlInitialize = 0
@@ -477,7 +477,7 @@ ProcError:
             System.Windows.Forms.Application.DoEvents()
 
             If CommControl.PortOpen = False Then
-                Err.Raise(-2147216501) 'ErrorCode.EXIT_CODE_ABORTED
+                Err.Raise(ABORT_CONNECTION) 'ErrorCode.EXIT_CODE_ABORTED
             End If
             
             szResponse = szResponse & CommControl.Input
@@ -606,9 +606,9 @@ ProcError:
         
         If lStatus Then
             If lStatus = 2 Then
-                Err.Raise(-2147216493)
+                Err.Raise(ERR_MODEM_COMMUNICATE)
             ElseIf lStatus = 1 Then
-                Err.Raise(-2147216491)
+                Err.Raise(ERR_NOCARRIER)
             Else
                 Err.Raise(lStatus)
             End If
@@ -658,7 +658,7 @@ ProcError:
         If bGrabbed Then
             cNewChar = value(0)
         Else
-            Err.Raise(-2147216478) 'Timeout reading MODBUS acknowledgement
+            Err.Raise(ERR_WAITFORCHAR) 'Timeout reading MODBUS acknowledgement
         End If
 
         GetCharacter = 0
