@@ -637,7 +637,7 @@ L1:
             Me.Refresh()
             iReturn = gCommControl.Connect(Me, False)
         Else
-            Err.Raise(-2147216501)
+            Err.Raise(ABORT_CONNECTION)
         End If
 
         If iReturn = 0 Then
@@ -715,7 +715,7 @@ L1:
         End If
 
         iReturn = CheckIP()
-        If iReturn <> 0 Then Err.Raise(-2147216471)
+        If iReturn <> 0 Then Err.Raise(ERR_INVALIDHOST)
 
 
         szIPAddress = gValidIp
@@ -786,7 +786,7 @@ L2:
                     MsgBox(GetMultiString(2025), , GetMultiString(449))
                     GoTo L1
                 Else
-                    If CheckIP() <> 0 Then Err.Raise(-2147216471)
+                    If CheckIP() <> 0 Then Err.Raise(ERR_INVALIDHOST)
                     cmTemp = New clsNetwork
                     With cmTemp
                         .RemoteHost = gValidIp
@@ -1054,9 +1054,9 @@ L1:
             Application.DoEvents()
             If Not gCommControl.AbortPending Then
                 iReturn = gCommControl.PortPrep(Me, True)
-                If iReturn Then Err.Raise(-2147216494)
+                If iReturn Then Err.Raise(ERR_PORTPREP)
             Else
-                Err.Raise(-2147216501)
+                Err.Raise(ABORT_CONNECTION)
             End If
         End If
 
@@ -1073,11 +1073,11 @@ L1:
                 iReturn = gCommControl.ControlInitialize(Me, True)
                 ' A ControlInitialize result of -2147216490 counts as success; any other nonzero
                 ' value stops the attempt.
-                If (iReturn <> 0) And (iReturn <> -2147216490) Then
-                    Err.Raise(-2147216493)
+                If (iReturn <> 0) And (iReturn <> ERR_MODEM_INIT) Then
+                    Err.Raise(ERR_MODEM_COMMUNICATE)
                 End If
             Else
-                Err.Raise(-2147216501)
+                Err.Raise(ABORT_CONNECTION)
             End If
         End If
 
@@ -1093,18 +1093,18 @@ L1:
                 If (iReturn) Then
                     ' Three Connect or Answer results pass through unchanged. Every other nonzero
                     ' result is reported as -2147216484.
-                    If (iReturn = -2147216493) Then
-                        Err.Raise(-2147216493)
-                    ElseIf (iReturn = -2147216491) Then
-                        Err.Raise(-2147216491)
-                    ElseIf (iReturn = -2147216469) Then
-                        Err.Raise(-2147216469)
+                    If (iReturn = ERR_MODEM_COMMUNICATE) Then
+                        Err.Raise(ERR_MODEM_COMMUNICATE)
+                    ElseIf (iReturn = ERR_NOCARRIER) Then
+                        Err.Raise(ERR_NOCARRIER)
+                    ElseIf (iReturn = ERR_MODEM_BUSY) Then
+                        Err.Raise(ERR_MODEM_BUSY)
                     Else
-                        Err.Raise(-2147216484)
+                        Err.Raise(ERR_CONNECTION_NOT_ESTABLISHED)
                     End If
                 End If
             Else
-                Err.Raise(-2147216501)
+                Err.Raise(ABORT_CONNECTION)
             End If
         End If
 
@@ -1171,9 +1171,9 @@ L1:
 
 
             iReturn = SMPasscode(szPasscode, Me, 5, False)
-            If (iReturn) Then Err.Raise(-2147216503)
+            If (iReturn) Then Err.Raise(ERR_CONNECTION_TERMINATED)
         Else
-            Err.Raise(-2147216501)
+            Err.Raise(ABORT_CONNECTION)
         End If
 
         ConnectToPanel = 0
@@ -1372,7 +1372,7 @@ L1:
                 Else
                     ' CheckIP must run first because PerformConnection reads the resolved address
                     ' from gValidIp.
-                    If CheckIP() <> 0 Then Err.Raise(-2147216471)
+                    If CheckIP() <> 0 Then Err.Raise(ERR_INVALIDHOST)
                     PerformConnection(eControlType.ctNetwork, eButtonType.btNetConnect, True)
                 End If
         End Select
@@ -1608,7 +1608,7 @@ L1:
 
         Dim Data As Object = msg.Data
         ' A reply with no data is handled as a failure and leads to Disconnect at L19.
-        If IsNothing(Data) Then Err.Raise(-2147216503)
+        If IsNothing(Data) Then Err.Raise(ERR_CONNECTION_TERMINATED)
         Dim szTemp As String, iReturn As Integer
         Dim Msg_Name As String = msg.Name
         Dim cmTemp As clsPanelMsg = GetGUIDObject(msg.ClientGUID)
@@ -1667,7 +1667,7 @@ L1:
                             InitQueue()
                             count = 0
                         Else : iReturn = SMTestComm(Me, 5, False)
-                            If iReturn Then Err.Raise(-2147216503)
+                            If iReturn Then Err.Raise(ERR_CONNECTION_TERMINATED)
                         End If
                     Else : szTemp = GetMultiString(1361)
                         AddStatus(szTemp)
@@ -1701,7 +1701,7 @@ L1:
                         AddLogEntry(szTemp, Nothing)
                         szTemp = GetMultiString(1976)
                         AddStatus(szTemp)
-                        Err.Raise(-2147196451)
+                        Err.Raise(ERR_ACCESS_DENIED)
                     End If
                 ElseIf szNewString = "TIMEOUT" Then
                 Else : Exit Sub
@@ -1715,7 +1715,7 @@ L1:
                     AddLogEntry(szTemp, Nothing)
                     szTemp = GetMultiString(1359)
                     AddStatus(szTemp)
-                    Err.Raise(-2147216473)
+                    Err.Raise(ERR_TIMEOUT)
                 Else
                     If m_CurrControl = eControlType.ctNetwork And gSettings.EncryptionType = 0 And m_bModemConnect = False Then
                         gTwoFish = Not (gTwoFish)
@@ -1734,7 +1734,7 @@ L1:
                 If Data(14) = ECommands.cmdAck Then
                     If m_bPinging Then
                         iReturn = SMTestComm(Me, 5, False)
-                        If iReturn Then Err.Raise(-2147216503)
+                        If iReturn Then Err.Raise(ERR_CONNECTION_TERMINATED)
                     Else
                         If Not m_bIs_Answering Then
                             m_bIs_Answering = True
@@ -1751,7 +1751,7 @@ L1:
                         Dim sPasscode As String = New String("0", 6)
                         Mid(sPasscode, 1, Len(txtPassCode.Text)) = Mid(txtPassCode.Text, 1, 6)
                         iReturn = SMPasscode(sPasscode, Me, 5, False)
-                        If (iReturn) Then Err.Raise(-2147216503)
+                        If (iReturn) Then Err.Raise(ERR_CONNECTION_TERMINATED)
                     End If
                 End If
             Case "Passcode Verification"
@@ -1766,15 +1766,15 @@ L1:
                     AddStatus(szTemp)
                     iReturn = SMGetVerInfo(Me, 5, False)
                 ElseIf Data(15) = &H24 Then ' PASSCODE_RESYNC
-                    Err.Raise(-2147216504)
+                    Err.Raise(ERR_INVALID_PASSCODE)
                 ElseIf Data(16) = &H2F Then  ' Invalid ASCII
                     szTemp = GetMultiString(280)
                     szTemp = ReplaceVariable(szTemp, "MAX", CStr(m_iRetryCount))
                     AddLogEntry(szTemp, Nothing)
                     szTemp = GetMultiString(1976)
                     AddStatus(szTemp)
-                    Err.Raise(-2147196451)
-                Else : Err.Raise(-2147216503)
+                    Err.Raise(ERR_ACCESS_DENIED)
+                Else : Err.Raise(ERR_CONNECTION_TERMINATED)
                 End If
             Case "Get Version Information"
                 Dim iBytes As Integer
@@ -1795,7 +1795,7 @@ L1:
                 ' Hex gives upper-case digits with no leading zero, so byte &H0A compares as "A".
                 ' gSettings.ProductID must match that form.
                 If Hex(Data(44)) <> gSettings.ProductID Then
-                    Err.Raise(-2147216486)
+                    Err.Raise(ERR_BADPANEL_TYPES)
                 End If
 
                 szTemp = GetMultiString(161)
@@ -1842,9 +1842,9 @@ L1:
                 gPIF.SavePIF(gPIF.Datfile)
                 gPIF.LoadPIF(gPIF.Datfile)
                 iReturn = SMAuthenticated(Me, 5, False)
-                If (iReturn) Then Err.Raise(-2147216503)
+                If (iReturn) Then Err.Raise(ERR_CONNECTION_TERMINATED)
             Case "RPS Authenticated"
-                If Data(14) <> ECommands.cmdAck Then Err.Raise(-2147216503)
+                If Data(14) <> ECommands.cmdAck Then Err.Raise(ERR_CONNECTION_TERMINATED)
                 iReturn = GetDSTStatus(Me, 5, False)
             Case "DST Status"
                 ' Heartbeat and diagnostic refresh are switched on before the reply is checked, so
@@ -1859,10 +1859,10 @@ L1:
                         panel_DST = 1
                     Else : panel_DST = &H0
                     End If
-                Else : Err.Raise(-2147216503)
+                Else : Err.Raise(ERR_CONNECTION_TERMINATED)
                 End If
                 iReturn = SMGetPanelMinUTC(Me, 5, False)
-                If iReturn Then Err.Raise(-2147216503)
+                If iReturn Then Err.Raise(ERR_CONNECTION_TERMINATED)
             Case "GetPanelMinUTC"   'RemoteLink 5 Support (Get Panel date and time)
 
                 If Data(14) = ECommands.cmdAck Then
@@ -1885,7 +1885,7 @@ L1:
                         If pMFU <> MFU_Sign Then _
                              pMFU = MFU_Sign
                     End If
-                Else : Err.Raise(-2147216503)
+                Else : Err.Raise(ERR_CONNECTION_TERMINATED)
                 End If
                 ' Closing runs frmCommInterface_Closed, which sets m_iStatus again from
                 ' AbortPending and Connected.
