@@ -124,7 +124,7 @@ DirtyDone:
 		' A nonzero result from the redraw is raised as an error so the handler logs it.
 		iRet = DisplayAreaStatus()
 		If iRet Then
-			VB.Err.Raise(-2147216102)
+			VB.Err.Raise(ERR_DISPLAYAREASTATUS)
 		End If
 		
 bailTheSub: 
@@ -213,7 +213,7 @@ bailTheSub:
 		
 		i = DisplayPointsStatus()
 		If i Then
-			VB.Err.Raise(-2147216094)
+			VB.Err.Raise(ERR_DISPLAYZONESTATUS)
 		End If
 		
 bailTheSub: 
@@ -279,13 +279,13 @@ bailTheSub:
 		i = GetCurrentInfo(True)
 		If i Then
 			'Fail
-			If i = -2147216481 Then
+			If i = ERR_EVENTHANGUP Then
 				VB.Err.Raise(i)
 			Else
 				If gCommControl.AbortPending Then
-					VB.Err.Raise(-2147216482)
+					VB.Err.Raise(ERR_PANELNOTRESPONDING)
 				Else
-					VB.Err.Raise(-2147216301)
+					VB.Err.Raise(ERR_GETDIAGCURRENT)
 				End If
 			End If
 		End If

@@ -248,7 +248,7 @@ VBPref_iRecordNum_Renamed_Dirty:
 		
 		' A nonzero result is turned into an error so it is logged through PROC_ERR like any other
 		' failure.
-		If hr Then Err.Raise(-2147216086)
+		If hr Then Err.Raise(ERR_DISPLAYFLAGSTATUS)
 		
 PROC_EXIT: 
 		' Errors while releasing references are ignored so PROC_EXIT never re-enters PROC_ERR.
@@ -349,7 +349,7 @@ VBPref_iRecordNum_Renamed_Dirty:
 		
 		
 		If hr Then
-			Err.Raise(-2147216086)
+			Err.Raise(ERR_DISPLAYFLAGSTATUS)
 		End If
 	
 		

@@ -193,7 +193,7 @@ Partial Friend Class frmDiag
         ' A nonzero result from DisplayPointsStatus is turned into a raised error, so it is logged
         ' and returned like any other failure.
         If iRetCode Then
-            Err.Raise(-2147216094, , , , )
+            Err.Raise(ERR_DISPLAYZONESTATUS, , , , )
         End If
 
         ReadPointsStatus = 0
@@ -281,7 +281,7 @@ PROC_ERR:
         If iRetCode Then
             ' A nonzero result from DisplayOutputsStatus is raised so it goes through the same
             ' logging path.
-            Err.Raise(-2147216101, , , , )
+            Err.Raise(ERR_DISPLAYOUTPUTSTATUS, , , , )
         End If
 
 
@@ -414,7 +414,7 @@ PROC_ERR:
         If iRetCode Then
             ' A nonzero result from DisplaySDIStatus is raised and logged like any other failure
             ' in this function.
-            Err.Raise(-2147216098, , , , )
+            Err.Raise(ERR_DISPLAYBUSSTATUS, , , , )
         End If
 
         ReadSDIStatus = 0

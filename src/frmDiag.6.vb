@@ -117,7 +117,7 @@ Partial Friend Class frmDiag
 			' ErrorHandler, so it is logged and its number is returned, as a read failure would
 			' be.
 			If Res Then
-				Err.Raise(-2147216086)
+				Err.Raise(ERR_DISPLAYFLAGSTATUS)
 			End If
 			
 		End With

@@ -375,7 +375,7 @@ PROC_ERR:
                                 ' Err.Raise jumps to PROC_ERR before the cell is cleared. The
                                 ' failing cell stays dirty, no later cell or parameter is sent in
                                 ' this call, and the function returns the raised number.
-                                If lRetVal <> 0 Then Err.Raise(-2147215597)
+                                If lRetVal <> 0 Then Err.Raise(ERR_SENDARMSTATE)
                                 ' Clear the cell only after the panel accepted it, so a later pass
                                 ' does not send it again. The grid shows "---" in its place.
                                 .Dirty = False
@@ -395,7 +395,7 @@ PROC_ERR:
                                 lRetVal = SetEZChimeMode(.Value, Me, 5, False)
                                 ' Each command raises its own error number, so the log shows which
                                 ' one failed.
-                                If lRetVal <> 0 Then Err.Raise(-2147215598)
+                                If lRetVal <> 0 Then Err.Raise(ERR_SENDWATCHMODEON)
                                 .Dirty = False
                                 .Value = ""
                                 .DisplayValue = "---"
@@ -413,7 +413,7 @@ PROC_ERR:
                                 ' This command takes no value, so each dirty cell sends it once.
                                 ' Two dirty cells send it twice.
                                 lRetVal = EZSilenceAlarms(Me, 5, False)
-                                If lRetVal <> 0 Then Err.Raise(-2147215599)
+                                If lRetVal <> 0 Then Err.Raise(ERR_SENDSILENCEBELL)
                                 .Dirty = False
                                 .Value = ""
                                 .DisplayValue = "---"
@@ -429,7 +429,7 @@ PROC_ERR:
                         With ACell
                             If .Dirty = True Then
                                 lRetVal = EZResetSensor(Me, 5, False)
-                                If lRetVal <> 0 Then Err.Raise(-2147215600)
+                                If lRetVal <> 0 Then Err.Raise(ERR_SENDRESETSENSOR)
                                 .Dirty = False
                                 .Value = ""
                                 .DisplayValue = "---"
@@ -496,7 +496,7 @@ PROC_ERR:
                             If .Dirty = True Then
                                 ' The cell's 1-based position is passed as the output number.
                                 lRetVal = SetEZOutput(.Value, oCount, Me, 5, False)
-                                If lRetVal <> 0 Then Err.Raise(-2147215595)
+                                If lRetVal <> 0 Then Err.Raise(ERR_SENDCHANGEOUTPUT)
                                 .Dirty = False
                                 .Value = ""
                                 .DisplayValue = "---"
@@ -571,10 +571,10 @@ PROC_ERR:
                                 Select Case .Value
                                     Case 0
                                         lRetVal = EZUnBypassPoint(pCount, Me, 5, False)
-                                        If lRetVal <> 0 Then Err.Raise(-2147215603)
+                                        If lRetVal <> 0 Then Err.Raise(ERR_SENDBYPASSPTS)
                                     Case 1
                                         lRetVal = EZBypassPoint(pCount, Me, 5, False)
-                                        If lRetVal <> 0 Then Err.Raise(-2147215604)
+                                        If lRetVal <> 0 Then Err.Raise(ERR_SENDUNBYPASSPTS)
                                 End Select
                                 .Dirty = False
                                 .Value = ""

@@ -228,23 +228,23 @@ HandleError:
 		' Each panel definition raises its own error code, so the log shows which one failed.
 		' Raising jumps to HandleError, which skips the remaining panels and the tab and button
 		' setup.
-		If iRc Then Err.Raise(-2147216204)
+		If iRc Then Err.Raise(ERR_DEFINEPANELPNL)
 
 		'Define Panel Area
 		iRc = DefineAreaPanel
-		If iRc Then Err.Raise(-2147216202)
+		If iRc Then Err.Raise(ERR_DEFINEAREAPNL)
 
 		'Define Points Panel
 		iRc = DefinePointsPanel
-		If iRc Then Err.Raise(-2147216194)
+		If iRc Then Err.Raise(ERR_DEFINEZONEPNL)
 
 		'Define Outputs Panel
 		iRc = DefineOutputsPanel
-		If iRc Then Err.Raise(-2147216201)
+		If iRc Then Err.Raise(ERR_DEFINEOUTPUTPNL)
 
 		'Define SDI Panel
 		iRc = DefineSDIPanel
-		If iRc Then Err.Raise(-2147216198)
+		If iRc Then Err.Raise(ERR_DEFINEBUSPNL)
 
         'Check if the Internal Diagnostics flag is enabled (Tab not required for Console Servers)
         Dim sRet As String = ""
@@ -260,7 +260,7 @@ HandleError:
 
 			'Define Flags Panel
 			iRc = DefineFlagsPanel
-			If iRc Then Err.Raise(-2147216186)
+			If iRc Then Err.Raise(ERR_DEFINEFLAGSPNL)
 		Else
 			'Remove the Flags page from the tab control
 			HideTabPage(SSTab1.TabPages.Item(4))
@@ -426,7 +426,7 @@ HandleError:
 		End If
 
 		' The grid is redrawn whether or not a value changed.
-		If DisplayOutputsStatus() Then Err.Raise(-2147216101)
+		If DisplayOutputsStatus() Then Err.Raise(ERR_DISPLAYOUTPUTSTATUS)
 
 ExitHere:
 		On Error Resume Next

@@ -55,7 +55,7 @@ Module modEZDiagFunctions
         ' from SendCmd counts as failure. Raising an error sends that failure through the same
         ' report-and-log path as any other error.
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
 
         EZResetSensor = 0
@@ -117,7 +117,7 @@ PROC_ERR:
 
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZDiagSilenceAlarms, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
 
         EZSilenceAlarms = 0
@@ -174,7 +174,7 @@ PROC_ERR:
 
         iRetVal = MsgObj.SendCmd(ECommands.cmdGetWSNHubStatus, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
 
         SMWSNHub = 0
@@ -228,7 +228,7 @@ PROC_ERR:
 
         iRetVal = MsgObj.SendCmd(ECommands.cmdREQ_PANELSTAT, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) 'failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) 'failed add to queue
         End If
 
         SMReqPanelStatusdiag = 0
@@ -282,7 +282,7 @@ PROC_ERR:
 
         iRetVal = MsgObj.SendCmd(ECommands.cmdControlCentre, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
 
         SMControlCentre = 0
@@ -331,7 +331,7 @@ PROC_ERR:
         End With
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZDiagFireAndBurgState, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
         GetEZFireAndBurgBellStates = 0
 PROC_EXIT:
@@ -373,7 +373,7 @@ PROC_ERR:
         End With
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZDiagUnAckPts, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
         GetEZUnAckPointAlarms = 0
 PROC_EXIT:
@@ -415,7 +415,7 @@ PROC_ERR:
         End With
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZDiagPtTrbls, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
         GetEZPointTroubles = 0
 PROC_EXIT:
@@ -457,7 +457,7 @@ PROC_ERR:
         End With
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZDiagPtBypassed, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
         GetEZPointBypassed = 0
 PROC_EXIT:
@@ -498,7 +498,7 @@ PROC_ERR:
         End With
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZDiagPtTampered, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
         GetEZPointTampered = 0
 PROC_EXIT:
@@ -539,7 +539,7 @@ PROC_ERR:
         End With
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZDiagWSNPtLowBatt, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
         GetEZWSNPointsLowBatt = 0
 PROC_EXIT:
@@ -581,7 +581,7 @@ PROC_ERR:
         End With
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZDiagChimeModeStat, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
         GetEZChimeModeStatus = 0
 PROC_EXIT:
@@ -626,7 +626,7 @@ PROC_ERR:
         End With
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZDiagPtElecStat, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
         GetEZPointElectricalStatus = 0
 PROC_EXIT:
@@ -670,7 +670,7 @@ PROC_ERR:
         End With
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZDiagWSNPtBattStat, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
         GetEZWSNPointBattStatus = 0
 PROC_EXIT:
@@ -715,7 +715,7 @@ PROC_ERR:
         End With
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZDiagWSNPtTrblStat, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
         GetEZWSNPointTrblStatus = 0
 PROC_EXIT:
@@ -756,7 +756,7 @@ PROC_ERR:
         End With
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZDiagReadMicroprocessorIDCode, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
         ReadMicroprocessorIDCode = 0
 PROC_EXIT:
@@ -800,7 +800,7 @@ PROC_ERR:
         End With
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZDiagWSNPtExtPowStat, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
         GetEZWSNPointExtPowStatus = 0
 PROC_EXIT:
@@ -845,7 +845,7 @@ PROC_ERR:
         End With
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZDiagEZBypassPoint, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
         EZBypassPoint = 0
 PROC_EXIT:
@@ -889,7 +889,7 @@ PROC_ERR:
         End With
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZDiagEZUnBypassPoint, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
         EZUnBypassPoint = 0
 PROC_EXIT:
@@ -930,7 +930,7 @@ PROC_ERR:
         End With
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZDiagOutputStatus, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
         GetEZOutputStatus = 0
 PROC_EXIT:
@@ -971,7 +971,7 @@ PROC_ERR:
         End With
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZDiagOutputState, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
         GetEZOutputState = 0
 PROC_EXIT:
@@ -1012,7 +1012,7 @@ PROC_ERR:
         End With
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZDiagOutputBattState, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
         GetEZOutputBattState = 0
 PROC_EXIT:
@@ -1053,7 +1053,7 @@ PROC_ERR:
         End With
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZDiagOutputExtPowStat, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
         GetEZOutputExtPwrStat = 0
 PROC_EXIT:
@@ -1094,7 +1094,7 @@ PROC_ERR:
         End With
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZDiagCtrlCenterStat, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
         GetEZCtrlCenterStat = 0
 PROC_EXIT:
@@ -1135,7 +1135,7 @@ PROC_ERR:
         End With
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZDiagWiredPtExpStat, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
         GetEZWiredPtExpStat = 0
 PROC_EXIT:
@@ -1176,7 +1176,7 @@ PROC_ERR:
         End With
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZAreaStat, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
         GetEZAreaStat = 0
 PROC_EXIT:
@@ -1221,7 +1221,7 @@ PROC_ERR:
         End With
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZPointStat, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
         GetEZPointStat = 0
 PROC_EXIT:
@@ -1276,7 +1276,7 @@ PROC_ERR:
 
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZDiagSetChimeMode, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
 
         SetEZChimeMode = 0
@@ -1345,7 +1345,7 @@ PROC_ERR:
 
         iRetVal = MsgObj.SendCmd(ECommands.cmdAck, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
 
         SetEZInternalFlags = 0
@@ -1400,7 +1400,7 @@ PROC_ERR:
 
         iRetVal = MsgObj.SendCmd(ECommands.cmdGetFlags, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
 
         GetEZFlagStat = 0
@@ -1465,7 +1465,7 @@ PROC_ERR:
 
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZDiagArmingState, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
 
         SetEZArmingState = 0
@@ -1522,7 +1522,7 @@ PROC_ERR:
 
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZResetEventAlert, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
 
         ResetEventAlert = 0
@@ -1591,7 +1591,7 @@ PROC_ERR:
 
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZSetOutput, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
 
         SetEZOutput = 0
@@ -1639,7 +1639,7 @@ PROC_ERR:
         End With
         iRetVal = MsgObj.SendCmd(ECommands.cmdEZDiagOutputLowSignalStrengthStatus, 40)
         If iRetVal Then
-            Err.Raise(-2147216503) ' failed add to queue
+            Err.Raise(ERR_CONNECTION_TERMINATED) ' failed add to queue
         End If
         GetOutputLowSignalStrengthStatus = 0
 PROC_EXIT:
