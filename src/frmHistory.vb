@@ -176,7 +176,7 @@ cmdCancel_Click_Error:
         ' A nonzero result is raised so that it is logged. ret is still nonzero in the Done
         ' section, which then disconnects.
         If ret <> 0 Then
-            Err.Raise(-2147216503)
+            Err.Raise(ERR_CONNECTION_TERMINATED)
         End If
 cmdOK_Click_Done:
         On Error Resume Next
@@ -220,7 +220,7 @@ cmdOK_Click_Error:
 
         If IsNothing(sz_BytesRead) Then
             ' Missing data goes through the error path, which disconnects.
-            Err.Raise(-2147216503)
+            Err.Raise(ERR_CONNECTION_TERMINATED)
         End If
 
         Select Case msg.Name
@@ -332,7 +332,7 @@ cmdOK_Click_Error:
                 ElseIf Status >= 16 And m_HistoryEventCount <= 32 And m_iStatus <> 2 Then
                     ret = SMGetEventlog(m_PrevTimestamp, Me, 5, False)
                     If ret <> 0 Then
-                        Err.Raise(-2147216503)
+                        Err.Raise(ERR_CONNECTION_TERMINATED)
                     End If
                 End If
 

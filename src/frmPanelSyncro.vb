@@ -235,7 +235,7 @@ L0:
         '
         lParms = msg.Data
         ' Raising here jumps to L6, which sets loCancel, so the port is disconnected.
-        If IsNothing(lParms) Then Call Err.Raise(-2147216503)
+        If IsNothing(lParms) Then Call Err.Raise(ERR_CONNECTION_TERMINATED)
         '
         If IsNothing(mSyncList) Then
             ' mSyncList is sized only once, from the last element of aDiffParms.
@@ -257,14 +257,14 @@ L0:
                 End If
             Case "PutPanelMinUTC"
                 ' A reply other than Ack raises an error, which ends in Disconnect.
-                If lParms(14) <> ECommands.cmdAck Then Call Err.Raise(-2147216497)
+                If lParms(14) <> ECommands.cmdAck Then Call Err.Raise(ERR_ERRORINSYNC)
                 Call WritePanelDate(Me, True)
             Case "Change Panel Date"
-                If lParms(14) <> ECommands.cmdAck Then Call Err.Raise(-2147216497)
+                If lParms(14) <> ECommands.cmdAck Then Call Err.Raise(ERR_ERRORINSYNC)
                 m_iStatus = 1
                 Call CheckPanelSyncronization(Me)
             Case "Get Wireless Data"
-                If lParms(14) <> ECommands.cmdAck Then Call Err.Raise(-2147216497)
+                If lParms(14) <> ECommands.cmdAck Then Call Err.Raise(ERR_ERRORINSYNC)
                 lPanelMsg = GetGUIDObject(msg.ClientGUID)
                 ' The block number comes from the original request, looked up by ClientGUID, and
                 ' is not read from the reply itself.

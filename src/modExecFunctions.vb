@@ -60,7 +60,7 @@ Module modExecFunctions
         ' Any non-zero rv is replaced by one fixed error number, so callers get that number back,
         ' never rv itself.
         If rv <> 0 Then
-            Err.Raise(-2147216503)
+            Err.Raise(ERR_CONNECTION_TERMINATED)
         End If
 
         SMChangeDateTime = 0
@@ -132,7 +132,7 @@ ErrorRtn:
         rv = pmsg.SendCmd(modFunctions.ECommands.cmdSendPasscode, 40)
 
         If rv <> 0 Then
-            Err.Raise(-2147216503)
+            Err.Raise(ERR_CONNECTION_TERMINATED)
         End If
 
         SMPasscode = 0
@@ -187,7 +187,7 @@ ErrorRtn:
         rv = pmsg.SendCmd(modFunctions.ECommands.cmdGETPANEL_DATETIME, 40)
 
         If rv <> 0 Then
-            Err.Raise(-2147216503)
+            Err.Raise(ERR_CONNECTION_TERMINATED)
         End If
 
         SMReqPanelDateTime = 0
@@ -242,7 +242,7 @@ ErrorRtn:
         rv = pmsg.SendCmd(modFunctions.ECommands.cmdGetVerInfo, 40)
 
         If rv <> 0 Then
-            Err.Raise(-2147216503)
+            Err.Raise(ERR_CONNECTION_TERMINATED)
         End If
 
         SMGetVerInfo = 0
@@ -293,7 +293,7 @@ ErrorRtn:
         rv = pmsg.SendCmd(modFunctions.ECommands.cmdDSTStatus, 40)
 
         If rv <> 0 Then
-            Err.Raise(-2147216503)
+            Err.Raise(ERR_CONNECTION_TERMINATED)
         End If
 
         GetDSTStatus = 0
@@ -340,7 +340,7 @@ ErrorRtn:
         rv = pmsg.SendCmd(modFunctions.ECommands.cmdAuth, 40)
 
         If rv <> 0 Then
-            Err.Raise(-2147216503)
+            Err.Raise(ERR_CONNECTION_TERMINATED)
         End If
 
         SMAuthenticated = 0
@@ -391,7 +391,7 @@ ErrorRtn:
         rv = pmsg.SendCmd(modFunctions.ECommands.cmdEXECUTE, 40)
 
         If rv <> 0 Then
-            Err.Raise(-2147216503)
+            Err.Raise(ERR_CONNECTION_TERMINATED)
         End If
 
         SMGetDSTstat = 0
@@ -443,7 +443,7 @@ ErrorRtn:
         rv = pmsg.SendCmd(modFunctions.ECommands.cmdREQ_PANELSTAT, 40)
 
         If rv <> 0 Then
-            Err.Raise(-2147216503)
+            Err.Raise(ERR_CONNECTION_TERMINATED)
         End If
 
         SMReqPanelStatus = 0
@@ -496,7 +496,7 @@ ErrorRtn:
         rv = pmsg.SendCmd(modFunctions.ECommands.cmdREQ_PANELSTAT, 40)
 
         If rv <> 0 Then
-            Err.Raise(-2147216503)
+            Err.Raise(ERR_CONNECTION_TERMINATED)
         End If
 
         SMHeartBeat = 0
@@ -544,7 +544,7 @@ ErrorRtn:
         rv = pmsg.SendCmd(modFunctions.ECommands.cmdPMFU, 40)
 
         If rv <> 0 Then
-            Err.Raise(-2147216503)
+            Err.Raise(ERR_CONNECTION_TERMINATED)
         End If
 
         SMGetPanelMinUTC = 0
@@ -592,7 +592,7 @@ ErrorRtn:
         rv = pmsg.SendCmd(modFunctions.ECommands.cmdCRC, 40)
 
         If rv <> 0 Then
-            Err.Raise(-2147216503)
+            Err.Raise(ERR_CONNECTION_TERMINATED)
         End If
 
         SMGetChksmsTmp = 0
@@ -649,7 +649,7 @@ ErrorRtn:
         rv = pmsg.SendCmd(modFunctions.ECommands.cmdPutPanelMinUTC, 40)
 
         If rv <> 0 Then
-            Err.Raise(-2147216503)
+            Err.Raise(ERR_CONNECTION_TERMINATED)
         End If
 
         SMPutPanelMinUTC = 0
@@ -702,7 +702,7 @@ ErrorRtn:
         rv = pmsg.SendCmd(modFunctions.ECommands.cmdFactorydefault, 40)
 
         If rv <> 0 Then
-            Err.Raise(-2147216503)
+            Err.Raise(ERR_CONNECTION_TERMINATED)
         End If
 
         SMFactorydefault = 0
@@ -751,7 +751,7 @@ ErrorRtn:
         rv = pmsg.SendCmd(modFunctions.ECommands.cmdGetInternalDiagnostics, 40)
 
         If rv <> 0 Then
-            Err.Raise(-2147216503)
+            Err.Raise(ERR_CONNECTION_TERMINATED)
         End If
 
         SMGetInternalDiagnostics = 0
@@ -811,7 +811,7 @@ ErrorRtn:
         rv = pmsg.SendCmd(modFunctions.ECommands.cmdGetEventlog, 40)
 
         If rv <> 0 Then
-            Err.Raise(-2147216503)
+            Err.Raise(ERR_CONNECTION_TERMINATED)
         End If
 
         SMGetEventlog = 0
@@ -859,7 +859,7 @@ ErrorRtn:
         rv = pmsg.SendCmd(modFunctions.ECommands.cmdTestReport, 40)
 
         If rv <> 0 Then
-            Err.Raise(-2147216503)
+            Err.Raise(ERR_CONNECTION_TERMINATED)
         End If
 
         SMTestreport = 0
@@ -914,7 +914,7 @@ ErrorRtn:
         rv = pmsg.SendCmd(modFunctions.ECommands.cmdEndSession, 40)
 
         If rv <> 0 Then
-            Err.Raise(-2147216503)
+            Err.Raise(ERR_CONNECTION_TERMINATED)
         End If
 
         SMEndSession = 0
@@ -978,7 +978,7 @@ ErrorRtn:
         rv = pmsg.SendCmd(modFunctions.ECommands.cmdTestCommPathIntegrity, 40)
 
         If rv <> 0 Then
-            Err.Raise(-2147216503)
+            Err.Raise(ERR_CONNECTION_TERMINATED)
         End If
 
         SMTestComm = 0
@@ -1032,7 +1032,7 @@ ErrorRtn:
         rv = pmsg.SendCmd(modFunctions.ECommands.cmdRIB, 40)
 
         If rv <> 0 Then
-            Err.Raise(-2147216503)
+            Err.Raise(ERR_CONNECTION_TERMINATED)
         End If
 
         GetEZWirelessData = 0
@@ -1085,7 +1085,7 @@ ErrorRtn:
         rv = pmsg.SendCmd(modFunctions.ECommands.cmdEXECUTE, modFunctions.EExecFunct.efNULL)
 
         If rv <> 0 Then
-            Err.Raise(-2147216503)
+            Err.Raise(ERR_CONNECTION_TERMINATED)
         End If
 
         SMNullCommand = 0
@@ -1133,7 +1133,7 @@ ErrorRtn:
         rv = pmsg.SendCmd(modFunctions.ECommands.cmdEXECUTE, modFunctions.EExecFunct.efNULL)
 
         If rv <> 0 Then
-            Err.Raise(-2147216503)
+            Err.Raise(ERR_CONNECTION_TERMINATED)
         End If
 
         SMWaitCommand = 0
@@ -1183,7 +1183,7 @@ ErrorRtn:
         rv = pmsg.SendCmd(modFunctions.ECommands.cmdGetChallenge, 40)
 
         If rv <> 0 Then
-            Err.Raise(-2147216503)
+            Err.Raise(ERR_CONNECTION_TERMINATED)
         End If
 
         SMGetChallenge = 0
@@ -1245,7 +1245,7 @@ ErrorRtn:
         rv = pmsg.SendCmd(modFunctions.ECommands.cmdEstablishConnection, 40)
 
         If rv <> 0 Then
-            Err.Raise(-2147216503)
+            Err.Raise(ERR_CONNECTION_TERMINATED)
         End If
 
         SMEstablishConnection = 0

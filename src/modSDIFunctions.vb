@@ -37,7 +37,7 @@ Module modSDIFunctions
 		If retval <> 0 Then
 			' Any non-zero result from SendCmd becomes this one error code, whatever value SendCmd
 			' returned.
-			Err.Raise(-2147216503)
+			Err.Raise(ERR_CONNECTION_TERMINATED)
 		End If
 		
 		SDIRequestCRC = CShort(0) 'No Error
@@ -101,7 +101,7 @@ ErrHandler:
 		
 		Dim retval As Integer = PanelMsg.SendCmd(ECommands.cmdWIB, 40)
 		If retval <> 0 Then
-			Err.Raise(-2147216503)
+			Err.Raise(ERR_CONNECTION_TERMINATED)
 		End If
 		
 		PutConfigurationData = 0 'No Error
@@ -153,7 +153,7 @@ ErrHandler:
 		
 		Dim retval As Integer = PanelMsg.SendCmd(ECommands.cmdRIB, 40)
 		If retval <> 0 Then
-			Err.Raise(-2147216503)
+			Err.Raise(ERR_CONNECTION_TERMINATED)
 		End If
 		
 		GetConfigurationData = 0 'No Error
@@ -200,7 +200,7 @@ ErrHandler:
 		
 		Dim retval As Integer = PanelMsg.SendCmd(ECommands.cmdRIB, 40)
 		If retval <> 0 Then
-			Err.Raise(-2147216503)
+			Err.Raise(ERR_CONNECTION_TERMINATED)
 		End If
 		
 		
