@@ -421,7 +421,7 @@ ProcError:
     ''' 0 without sending anything.
     ''' </summary>
     Private Function ModemTextCmd(ByRef szATCmd As String, ByRef szSuccessResponse As String, ByRef szFailResponse As String, ByRef lTimeOut As Integer) As Integer
-        Dim lEndTime As Date
+        Dim dteEndTime As Date
         Dim CmdAddrs, NumCmds As Object
         Dim szResponse As String
         Dim arg As Byte()
@@ -466,13 +466,13 @@ ProcError:
         ' Stays at 2 (timeout) unless the loop finds a match.
         ModemTextCmd = 2
         'TIMEOUT
-        lEndTime = Date.Now.AddSeconds(lTimeOut)
+        dteEndTime = Date.Now.AddSeconds(lTimeOut)
         
         ' This pause counts against the deadline. With a timeout of 1 the deadline has already
         ' passed here, so the loop never runs and the call returns 2. Those callers get only the
         ' send and the pause.
         Thread.Sleep(2100)
-        Do Until Date.Now > lEndTime Or m_bAbortPending
+        Do Until Date.Now > dteEndTime Or m_bAbortPending
             
             System.Windows.Forms.Application.DoEvents()
 
@@ -637,10 +637,10 @@ ProcError:
     Public Function GetCharacter(ByRef cNewChar As Byte, ByVal lTimeoutSeconds As Integer) As Integer
         Dim value As Object
         Dim bGrabbed As Boolean
-        Dim lEndTime As Date
+        Dim dteEndTime As Date
         On Error GoTo ProcError
 
-        lEndTime = Date.Now.AddSeconds(lTimeoutSeconds)
+        dteEndTime = Date.Now.AddSeconds(lTimeoutSeconds)
         CommControl.InputLen = 1
         ' Leaves the port in binary mode with InputLen 1. ModemTextCmd sets text mode and InputLen
         ' 0 again on each call.
@@ -653,7 +653,7 @@ ProcError:
                 bGrabbed = True
             End If
 
-        Loop Until ((Date.Now > lEndTime) Or bGrabbed)
+        Loop Until ((Date.Now > dteEndTime) Or bGrabbed)
 
         If bGrabbed Then
             cNewChar = value(0)
@@ -819,10 +819,10 @@ ProcError:
     
 	Public Function SetCharacter(ByVal lTimeoutSeconds As Integer) As Integer
 		Dim bSent As Boolean
-		Dim lEndTime As Date
+		Dim dteEndTime As Date
 		On Error GoTo ProcError
 
-		lEndTime = Date.Now.AddSeconds(lTimeoutSeconds)
+		dteEndTime = Date.Now.AddSeconds(lTimeoutSeconds)
 		Dim value1 As Object = "#*#*#*"
 
 		bSent = False
@@ -832,7 +832,7 @@ ProcError:
 				bSent = True
 			End If
 
-		Loop Until ((Date.Now > lEndTime) Or bSent)
+		Loop Until ((Date.Now > dteEndTime) Or bSent)
 
 	ProcExit:
 		On Error Resume Next
