@@ -165,7 +165,7 @@ Module modICMP
         lReturnCode = 1
 
         'Set timeout
-        lTimeOutMs = CInt(TimeOut) * 1000
+        lTimeOutMs = TimeOut * 1000
         If lTimeOutMs <= Short.MaxValue Then TimeOut = CShort(lTimeOutMs)
 
         'Get a handle
