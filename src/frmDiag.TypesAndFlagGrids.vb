@@ -216,7 +216,7 @@ Partial Friend Class frmDiag
 						If lParam.Dirty Then
 							For i = 1 To lParam.DiagCells.Count
 								If lParam.DiagCells.Item(i).Dirty Then
-									GoTo VBPref_iRecordNum_Renamed_Dirty
+									GoTo GotDirty
 								End If
 							Next 
 						End If
@@ -230,7 +230,7 @@ Partial Friend Class frmDiag
 				Else
 ' Reached both when this cell became pending and by jump from the scan above when another cell is
 ' still pending.
-VBPref_iRecordNum_Renamed_Dirty: 
+GotDirty: 
 					' Auto-refresh is switched off while changes are pending, and its prior state
 					' goes to m_iCheck when the first change becomes pending.
 					oPage.Dirty = True
@@ -325,7 +325,7 @@ PROC_ERR:
 						If lParam.Dirty Then
 							For i = 1 To lParam.DiagCells.Count
 								If lParam.DiagCells.Item(i).Dirty Then
-									GoTo VBPref_iRecordNum_Renamed_Dirty
+									GoTo GotDirty
 								End If
 							Next 
 						End If
@@ -335,7 +335,7 @@ PROC_ERR:
 					cmdSendChanges.Visible = False
 					chkAutoRefresh.CheckState = m_iCheck
 				Else
-VBPref_iRecordNum_Renamed_Dirty: 
+GotDirty: 
 					oPage.Dirty = True
 					oParam.Dirty = True
 					If Not cmdSendChanges.Visible Then m_iCheck = chkAutoRefresh.CheckState
