@@ -366,15 +366,11 @@ HandleError:
 	Private Sub vsAreaStat_MouseMoveEvent(ByVal sender As Object, ByVal e As AxVSFlex8U._IVSFlexGridEvents_MouseMoveEvent) Handles vsAreaStat.MouseMoveEvent
 		' The tooltip shows the full text of the cell under the mouse, including text cut off by
 		' the column width.
-		If vsAreaStat.MouseRow >= 0 And vsAreaStat.MouseCol >= 0 Then
-			ToolTip1.SetToolTip(vsAreaStat, vsAreaStat.TextMatrix(vsAreaStat.MouseRow, vsAreaStat.MouseCol))
-		End If
+		ShowCellToolTip(vsAreaStat)
 	End Sub
 
 	Private Sub vsControlcentre_MouseMoveEvent(ByVal sender As Object, ByVal e As AxVSFlex8U._IVSFlexGridEvents_MouseMoveEvent) Handles vsControlcentre.MouseMoveEvent
-		If vsControlcentre.MouseRow >= 0 And vsControlcentre.MouseCol >= 0 Then
-			ToolTip1.SetToolTip(vsControlcentre, vsControlcentre.TextMatrix(vsControlcentre.MouseRow, vsControlcentre.MouseCol))
-		End If
+		ShowCellToolTip(vsControlcentre)
 	End Sub
 
 	Private Sub vsOutputsStat_DblClick1(ByVal sender As Object, ByVal e As System.EventArgs) Handles vsOutputsStat.DblClick
@@ -447,9 +443,7 @@ HandleError:
 	End Sub
 
 	Private Sub vsOutputsStat_MouseMoveEvent(ByVal sender As Object, ByVal e As AxVSFlex8U._IVSFlexGridEvents_MouseMoveEvent) Handles vsOutputsStat.MouseMoveEvent
-		If vsOutputsStat.MouseRow >= 0 And vsOutputsStat.MouseCol >= 0 Then
-			ToolTip1.SetToolTip(vsOutputsStat, vsOutputsStat.TextMatrix(vsOutputsStat.MouseRow, vsOutputsStat.MouseCol))
-		End If
+		ShowCellToolTip(vsOutputsStat)
 	End Sub
 
 	Private Sub vsPanelStat_DblClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles vsPanelStat.DblClick

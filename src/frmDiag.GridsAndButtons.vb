@@ -158,10 +158,18 @@ bailTheSub:
 	
 	Private Sub vsPanelStat_MouseMoveEvent(ByVal sender As Object, ByVal e As AxVSFlex8U._IVSFlexGridEvents_MouseMoveEvent) Handles vsPanelStat.MouseMoveEvent
 		
-		If vsPanelStat.MouseRow >= 0 And vsPanelStat.MouseCol >= 0 Then
-			ToolTip1.SetToolTip(vsPanelStat, vsPanelStat.TextMatrix(vsPanelStat.MouseRow, vsPanelStat.MouseCol))
-		End If
+		ShowCellToolTip(vsPanelStat)
 		
+	End Sub
+
+	''' <summary>
+	''' Shows the full text of the cell under the mouse as the grid's tooltip. Outside any cell the
+	''' mouse row or column is -1, where TextMatrix raises, so nothing is shown there.
+	''' </summary>
+	Private Sub ShowCellToolTip(ByVal grid As AxVSFlex8U.AxVSFlexGrid)
+		If grid.MouseRow >= 0 And grid.MouseCol >= 0 Then
+			ToolTip1.SetToolTip(grid, grid.TextMatrix(grid.MouseRow, grid.MouseCol))
+		End If
 	End Sub
 	
 	

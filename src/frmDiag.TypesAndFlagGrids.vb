@@ -153,15 +153,11 @@ Partial Friend Class frmDiag
 	End Sub
 	
 	Private Sub vsPointsStat_MouseMoveEvent(ByVal sender As System.Object, ByVal e As AxVSFlex8U._IVSFlexGridEvents_MouseMoveEvent) Handles vsPointsStat.MouseMoveEvent
-		If VsPointsStat.MouseRow >= 0 And VsPointsStat.MouseCol >= 0 Then
-			ToolTip1.SetToolTip(VsPointsStat, VsPointsStat.TextMatrix(VsPointsStat.MouseRow, VsPointsStat.MouseCol))
-		End If
+		ShowCellToolTip(VsPointsStat)
 	End Sub
 	
 	Private Sub vsWpe_MouseMoveEvent(ByVal sender As System.Object, ByVal e As AxVSFlex8U._IVSFlexGridEvents_MouseMoveEvent) Handles vsWpe.MouseMoveEvent
-		If vsWpe.MouseRow >= 0 And vsWpe.MouseCol >= 0 Then
-			ToolTip1.SetToolTip(vsWpe, vsWpe.TextMatrix(vsWpe.MouseRow, vsWpe.MouseCol))
-		End If
+		ShowCellToolTip(vsWpe)
 	End Sub
 	
 	Private Sub vsFlagstat1_DblClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles vsFlagstat1.DblClick
@@ -276,9 +272,7 @@ PROC_ERR:
 	End Sub
 	
 	Private Sub vsFlagstat1_MouseMoveEvent(ByVal sender As System.Object, ByVal e As AxVSFlex8U._IVSFlexGridEvents_MouseMoveEvent) Handles vsFlagstat1.MouseMoveEvent
-		If vsFlagstat1.MouseRow >= 0 And vsFlagstat1.MouseCol >= 0 Then
-			ToolTip1.SetToolTip(vsFlagstat1, vsFlagstat1.TextMatrix(vsFlagstat1.MouseRow, vsFlagstat1.MouseCol))
-		End If
+		ShowCellToolTip(vsFlagstat1)
 	End Sub
 	
 	Private Sub vsFlagstat2_DblClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles vsFlagstat2.DblClick
@@ -376,15 +370,11 @@ PROC_ERR:
 	End Sub
 	
 	Private Sub vsFlagstat2_MouseMoveEvent(ByVal sender As System.Object, ByVal e As AxVSFlex8U._IVSFlexGridEvents_MouseMoveEvent) Handles vsFlagstat2.MouseMoveEvent
-		If vsFlagstat2.MouseRow >= 0 And vsFlagstat2.MouseCol >= 0 Then
-			ToolTip1.SetToolTip(vsFlagstat2, vsFlagstat2.TextMatrix(vsFlagstat2.MouseRow, vsFlagstat2.MouseCol))
-		End If
+		ShowCellToolTip(vsFlagstat2)
 	End Sub
 	
 	Private Sub vsWireless_MouseMoveEvent(ByVal sender As System.Object, ByVal e As AxVSFlex8U._IVSFlexGridEvents_MouseMoveEvent) Handles vsWireless.MouseMoveEvent
-		If vsWireless.MouseRow >= 0 And vsWireless.MouseCol >= 0 Then
-			ToolTip1.SetToolTip(vsWireless, vsWireless.TextMatrix(vsWireless.MouseRow, vsWireless.MouseCol))
-		End If
+		ShowCellToolTip(vsWireless)
 	End Sub
 	
 	''' <summary>
