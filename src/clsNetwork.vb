@@ -717,10 +717,11 @@ L1:
 
         Buffer = msg.Data
 
+        Dim bTwoFish As Boolean = gTwoFish
         If gSettings.EncryptionType = NET_RpsTLB.ICommSettings.eEncryptionTypes.ettwo_fish Then
-            gTwoFish = gTwoFish And (UBound(Buffer) - 17) Mod 16 = 0
+            bTwoFish = gTwoFish And (UBound(Buffer) - 17) Mod 16 = 0
         End If
-        If gTwoFish = True Then
+        If bTwoFish = True Then
             If (UBound(Buffer) - 17) Mod 16 = 0 Then
                 DebugPrint("Decrypting: " & DebugConvert(Buffer))
                 outtemp = DecryptData(Buffer, m_sEncryptionKey) 'client supplies key
@@ -1107,10 +1108,11 @@ L1:
         Dim varOut As Object
 
         baTmpData = baData
+        Dim bTwoFish As Boolean = gTwoFish
         If gSettings.EncryptionType = NET_RpsTLB.ICommSettings.eEncryptionTypes.ettwo_fish Then
-            gTwoFish = gTwoFish And (UBound(baTmpData) - 17) Mod 16 = 0
+            bTwoFish = gTwoFish And (UBound(baTmpData) - 17) Mod 16 = 0
         End If
-        If gTwoFish = True Then
+        If bTwoFish = True Then
             If (UBound(baTmpData) - 17) Mod 16 = 0 Then
                 DebugPrint("Decrypting: " & DebugConvert(baTmpData))
                 baOut = DecryptData(baTmpData, m_sEncryptionKey)

@@ -51,10 +51,40 @@ Public Class ControlsTests
 	''' </summary>
 	<Fact>
 	Public Sub NetworkSendDataSendsTheDatagram()
+		ThroughNetwork(New TestSettings With {.sTimeOut = "5", .sRemoteHost = "127.0.0.1"}, False,
+			Sub(send, peer)
+				Dim sender As New System.Net.IPEndPoint(System.Net.IPAddress.Any, 0)
+				send()
+				Assert.Equal(New Byte() {&H77, 0, 4, &H81}, peer.Receive(sender))
+				Assert.Equal("127.0.0.1", sender.Address.ToString())
+			End Sub)
+	End Sub
+
+	''' <summary>
+	''' With TwoFish chosen, a datagram that is no whole number of cipher blocks is dropped and the
+	''' link stays encrypted: the next message still goes out as IV, length and one block.
+	''' </summary>
+	<Fact>
+	Public Sub AnUnalignedDatagramLeavesTheLinkEncrypted()
+		ThroughNetwork(New TestSettings With {.sTimeOut = "5", .sRemoteHost = "127.0.0.1", .sEncryptionKey = "00112233445566778899AABBCCDDEEFF",
+				.EncryptionType = NET_RpsTLB.ICommSettings.eEncryptionTypes.ettwo_fish}, True,
+			Sub(send, peer)
+				Dim sender As New System.Net.IPEndPoint(System.Net.IPAddress.Any, 0)
+				send()
+				Assert.Equal(18 + 16, peer.Receive(sender).Length)
+				peer.Send(New Byte() {&H44, 0, 9}, 3, sender)
+				Session.Until(Function() False, 1)
+				send()
+				Assert.Equal(18 + 16, peer.Receive(sender).Length)
+			End Sub)
+	End Sub
+
+	''' <summary>A clsNetwork on frmMsgQueue's socket; send sends a Keep Alive to peer, a UdpClient on the loopback address.</summary>
+	Private Shared Sub ThroughNetwork(ByVal settings As TestSettings, ByVal twoFish As Boolean, ByVal action As Action(Of Action, System.Net.Sockets.UdpClient))
 		NET_CommEz200.modGlobals.gErrObj = New ErrorObject.clsErrorObject
 		NET_CommEz200.modGlobals.gGUIDObjects = New Microsoft.VisualBasic.Collection
-		NET_CommEz200.modGlobals.gSettings = New TestSettings With {.sTimeOut = "5", .sRemoteHost = "127.0.0.1"}
-		NET_CommEz200.modGlobals.gTwoFish = False
+		NET_CommEz200.modGlobals.gSettings = settings
+		NET_CommEz200.modGlobals.gTwoFish = twoFish
 		Dim q As New NET_CommEz200.frmMsgQueue
 		NET_CommEz200.modGlobals.FQueue = q
 		Dim net As NET_CommEz200._IControlType = Nothing
@@ -76,11 +106,7 @@ Public Class ControlsTests
 				msg.ClientGUID = panelMsg.szGUID
 				msg.Data = New Byte() {&H77, 0, 4, &H81}
 
-				net.SendData(msg)
-
-				Dim sender As New System.Net.IPEndPoint(System.Net.IPAddress.Any, 0)
-				Assert.Equal(New Byte() {&H77, 0, 4, &H81}, peer.Receive(sender))
-				Assert.Equal("127.0.0.1", sender.Address.ToString())
+				action(Sub() net.SendData(msg), peer)
 			Finally
 				If net IsNot Nothing Then net.ControlDisconnect()
 				NET_CommEz200.modGlobals.FQueue = Nothing
