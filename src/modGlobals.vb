@@ -233,7 +233,7 @@ Module modGlobals
         ' Each setting uses "-1" as its missing-value marker; when that comes back, the default is
         ' written to the registry and used. A non-numeric stored value makes CShort or CInt fail.
         ' That jumps to the handler and skips every later step, including creation of
-        ' gGUIDObjects, gString and gErrObj.
+        ' gGUIDObjects and gString; the handler makes gErrObj if it is not there yet.
         gRPSPath = ReadFromRegistry(VIPER_EXE, "Setup", "RPSPath", "-1")
         If gRPSPath = "-1" Then
             WriteToRegistry(VIPER_EXE, "Setup", "RPSPath", "C:\RPS")
@@ -356,6 +356,7 @@ InitApplicationVariables_Exit:
 
 InitApplicationVariables_Error:
         InitApplicationVariables = Err.Number
+        If gErrObj Is Nothing Then gErrObj = New ErrorObject.clsErrorObject
         With gErrObj
             ' Start-up failures use level 10 and show a message box; most other routines log
             ' quietly at gWarningLevel.

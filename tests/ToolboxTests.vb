@@ -79,4 +79,27 @@ Public Class ToolboxTests
 		InitApplicationVariables()
 		Assert.Equal(7, CInt(gNumOfNaks))
 	End Sub
+
+	''' <summary>
+	''' A stored setting that is no number stops the start before the error object is made: the
+	''' handler still reports the error and returns its number.
+	''' </summary>
+	<Fact>
+	Public Sub ASettingThatIsNoNumberIsReportedAndReturned()
+		WriteToRegistry("RPS", "Setup", "WarningLevel", "high")
+		gErrObj = Nothing
+		Dim closer As New Timer With {.Interval = 200}
+		AddHandler closer.Tick, Sub()
+			For Each f As Form In Application.OpenForms
+				If f.GetType().Name = "MessageBoxForm" Then f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+			Next
+		End Sub
+		closer.Start()
+		Try
+			Assert.Equal(13, InitApplicationVariables())
+		Finally
+			closer.Dispose()
+			WriteToRegistry("RPS", "Setup", "WarningLevel", "5")
+		End Try
+	End Sub
 End Class
