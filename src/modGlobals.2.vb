@@ -23,9 +23,8 @@ Friend Module modGlobals
       End If
    End Sub
    ''' <summary>
-   ''' Writes the string as UTF-16, two bytes per character. The destination must hold at least 2 *
-   ''' Len(strval) bytes, e.g. 6 bytes for "ABC". NumBytes does not limit how much is copied,
-   ''' because the array sized from it is replaced by GetBytes.
+   ''' Writes the string as UTF-16, two bytes per character, e.g. 6 bytes for "ABC", but no more
+   ''' than NumBytes bytes.
    ''' </summary>
    Public Sub CopyMemoryStr(ByVal lMemPtr As Integer, ByVal strval As String, ByVal NumBytes As Integer)
       Dim bytes(NumBytes - 1) As Byte
@@ -35,7 +34,7 @@ Friend Module modGlobals
       bytes = System.Text.Encoding.Unicode.GetBytes(strval)
 
       ' Copy the bytes to the unmanaged memory pointer
-      System.Runtime.InteropServices.Marshal.Copy(bytes, 0, DestRef, bytes.Length)
+      System.Runtime.InteropServices.Marshal.Copy(bytes, 0, DestRef, Math.Min(bytes.Length, NumBytes))
 
       bytes = Nothing
    End Sub

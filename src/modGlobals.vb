@@ -1443,11 +1443,10 @@ RemoveGUIDObject_Error:
         Dim bytestr(NumBytes - 1) As Byte
         Dim ssst As IntPtr
         ssst = New IntPtr(lMemPtr)
-        ' The array is replaced by the UTF-16 bytes of strval, so 2 × Len(strval) bytes are
-        ' written whatever NumBytes says, e.g. 4 for "AB". No terminating zero is added, and the
-        ' destination must have room.
+        ' The array is replaced by the UTF-16 bytes of strval, 2 × Len(strval) bytes, e.g. 4 for
+        ' "AB"; at most NumBytes of them are written. No terminating zero is added.
         bytestr = System.Text.Encoding.Unicode.GetBytes(strval)
-        Marshal.Copy(bytestr, 0, ssst, bytestr.Length)
+        Marshal.Copy(bytestr, 0, ssst, Math.Min(bytestr.Length, NumBytes))
         bytestr = Nothing
     End Sub
 
