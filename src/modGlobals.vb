@@ -205,7 +205,7 @@ Module modGlobals
     Public Const PAGE_READWRITE As Short = &H4S
 
 
-    Public Declare Sub CopyMemory Lib "kernel32" Alias "RtlMoveMemory" (ByRef dest As Object, ByRef Source As Object, ByVal NumBytes As Integer)
+    Public Declare Sub CopyMemory Lib "kernel32" Alias "RtlMoveMemory" (ByVal dest As IntPtr, ByVal Source As IntPtr, ByVal NumBytes As Integer)
 
 
     'Little bit of tidbit to make help work.
