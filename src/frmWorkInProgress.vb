@@ -404,7 +404,7 @@ L2:
         End If
         Exit Sub
 L3:
-        lErrNumber = Err.Number
+        lErrNo = Err.Number
         bCommError = True
         With gErrObj
             .Add(Err.Number.ToString, "", "", 0, Today, TimeOfDay, -1, mcMODULE_NAME, "ResponseReceived()", "", 0, "", "", gWarningLevel, "")
