@@ -32,10 +32,6 @@ Partial Friend Class frmImmediate
             End If
         End If
         InitializeComponent()
-        AddHandler Me.Closed, AddressOf frmImmediate_Closed
-        AddHandler Me.Resize, AddressOf frmImmediate_Resize
-        AddHandler cmdDump.Click, AddressOf cmdDump_Click
-        AddHandler cmdClear.Click, AddressOf cmdClear_Click
     End Sub
 
     Public Shared Property DefInstance() As frmImmediate
