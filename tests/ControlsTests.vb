@@ -51,7 +51,7 @@ Public Class ControlsTests
 	''' </summary>
 	<Fact>
 	Public Sub NetworkSendDataSendsTheDatagram()
-		ThroughNetwork(New TestSettings With {.sTimeOut = "5", .sRemoteHost = "127.0.0.1"}, False,
+		ThroughNetwork(New TestSettings With {.sTimeOut = "5", .sRemoteHost = "127.0.0.1"},
 			Sub(send, peer)
 				Dim sender As New System.Net.IPEndPoint(System.Net.IPAddress.Any, 0)
 				send()
@@ -67,7 +67,7 @@ Public Class ControlsTests
 	<Fact>
 	Public Sub AnUnalignedDatagramLeavesTheLinkEncrypted()
 		ThroughNetwork(New TestSettings With {.sTimeOut = "5", .sRemoteHost = "127.0.0.1", .sEncryptionKey = "00112233445566778899AABBCCDDEEFF",
-				.EncryptionType = NET_RpsTLB.ICommSettings.eEncryptionTypes.ettwo_fish}, True,
+				.EncryptionType = NET_RpsTLB.ICommSettings.eEncryptionTypes.ettwo_fish},
 			Sub(send, peer)
 				Dim sender As New System.Net.IPEndPoint(System.Net.IPAddress.Any, 0)
 				send()
@@ -79,12 +79,12 @@ Public Class ControlsTests
 			End Sub)
 	End Sub
 
-	''' <summary>A clsNetwork on frmMsgQueue's socket; send sends a Keep Alive to peer, a UdpClient on the loopback address.</summary>
-	Private Shared Sub ThroughNetwork(ByVal settings As TestSettings, ByVal twoFish As Boolean, ByVal action As Action(Of Action, System.Net.Sockets.UdpClient))
+	''' <summary>A clsNetwork on frmMsgQueue's socket, encrypting when the settings choose TwoFish; send sends a Keep Alive to peer, a UdpClient on the loopback address.</summary>
+	Private Shared Sub ThroughNetwork(ByVal settings As TestSettings, ByVal action As Action(Of Action, System.Net.Sockets.UdpClient))
 		NET_CommEz200.modGlobals.gErrObj = New ErrorObject.clsErrorObject
 		NET_CommEz200.modGlobals.gGUIDObjects = New Microsoft.VisualBasic.Collection
 		NET_CommEz200.modGlobals.gSettings = settings
-		NET_CommEz200.modGlobals.gTwoFish = twoFish
+		NET_CommEz200.modGlobals.gTwoFish = settings.EncryptionType <> NET_RpsTLB.ICommSettings.eEncryptionTypes.eNone
 		Dim q As New NET_CommEz200.frmMsgQueue
 		NET_CommEz200.modGlobals.FQueue = q
 		Dim net As NET_CommEz200._IControlType = Nothing
